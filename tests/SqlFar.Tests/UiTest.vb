@@ -1,0 +1,167 @@
+Imports System.Data.SQLite
+Imports System.Reflection
+
+''' <summary>
+''' Drives the program as a user does: each test gets a new My.Forms.Form1, shown, with its own
+''' folder as History_Dir and current directory, and a timer answers the windows a click opens.
+''' </summary>
+Public MustInherit Class UiTest
+    Implements IDisposable
+
+    Protected ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "sqlfar-" & Guid.NewGuid().ToString("N"))
+    Protected ReadOnly Main As SqlFar.Form1
+    ''' <summary>The text of every message box shown while Answer ran.</summary>
+    Protected ReadOnly Shown As New List(Of String)
+
+    Protected Sub New(Optional ByVal history As String = "<SQLFAR-HISTORY></SQLFAR-HISTORY>")
+        Directory.CreateDirectory(Dir)
+        If history IsNot Nothing Then File.WriteAllText(Path.Combine(Dir, "history.xml"), history)
+        SqlFar.Globals.History_Dir = Dir
+        Environment.CurrentDirectory = Dir
+        Main = SqlFar.My.MyProject.Forms.Form1
+        Answer(Sub() Main.Show())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Main.IsDisposed Then Answer(Sub() Main.Close())
+        SqlFar.My.MyProject.Forms.Form1 = Nothing
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Directory.Delete(Dir, True)
+    End Sub
+
+    ''' <summary>
+    ''' Runs act while a timer answers the modal windows it opens: each reply in turn, and OK to a
+    ''' message box that the next reply does not take. Fails when a reply was never taken.
+    ''' </summary>
+    Protected Sub Answer(ByVal act As Action, ByVal ParamArray replies As Func(Of Boolean)())
+        Dim queue As New Queue(Of Func(Of Boolean))(replies)
+        Dim seen As New HashSet(Of Form)
+        Dim deadline As DateTime = DateTime.Now.AddSeconds(30)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                Dim box As Form = OpenBox()
+                If box IsNot Nothing AndAlso seen.Add(box) Then Shown.Add(CStr(Field(box, "msgbox_text")))
+                If queue.Count > 0 AndAlso queue.Peek()() Then
+                    queue.Dequeue()
+                ElseIf box IsNot Nothing Then
+                    box.DialogResult = DialogResult.OK
+                ElseIf DateTime.Now > deadline Then
+                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                        f.DialogResult = DialogResult.Cancel
+                    Next
+                End If
+            End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Dispose()
+        End Try
+        Assert.Empty(queue)
+    End Sub
+
+    ''' <summary>Answers the next message box with result.</summary>
+    Protected Shared Function Reply(ByVal result As DialogResult) As Func(Of Boolean)
+        Return Function()
+                   Dim box As Form = OpenBox()
+                   If box Is Nothing Then Return False
+                   box.DialogResult = result
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Answers dlg, once open, with path (quoted names for several files), or cancels it for Nothing.</summary>
+    Protected Shared Function Pick(ByVal dlg As CommonDialog, ByVal path As String) As Func(Of Boolean)
+        Return Function()
+                   Dim form As Form = Field(dlg, "form")
+                   If form Is Nothing OrElse Not form.Visible Then Return False
+                   If path Is Nothing Then
+                       DirectCast(Field(dlg, "cancelButton"), Button).PerformClick()
+                   ElseIf TypeOf dlg Is FolderBrowserDialog Then
+                       DirectCast(dlg, FolderBrowserDialog).SelectedPath = path
+                       DirectCast(Field(dlg, "okButton"), Button).PerformClick()
+                   Else
+                       DirectCast(Field(dlg, "fileNameComboBox"), ComboBox).Text = path
+                       DirectCast(Field(dlg, "openSaveButton"), Button).PerformClick()
+                   End If
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function OpenBox() As Form
+        Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
+    End Function
+
+    Private Shared Function Field(ByVal o As Object, ByVal name As String) As Object
+        Dim t As Type = o.GetType()
+        While t IsNot Nothing
+            Dim fi As FieldInfo = t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+            If fi IsNot Nothing Then Return fi.GetValue(o)
+            t = t.BaseType
+        End While
+        Return Nothing
+    End Function
+
+    ''' <summary>The first open window of type T.</summary>
+    Protected Shared Function Window(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault()
+    End Function
+
+    ''' <summary>Creates an archive in Dir through the toolbar's New Sqlfar.</summary>
+    Protected Function NewArchive(ByVal name As String) As String
+        Answer(Sub() Main.ToolStripButton1.PerformClick(), Pick(Main.SaveFileDialog1, Path.Combine(Dir, name)))
+        Return Main.sqlfar
+    End Function
+
+    ''' <summary>Writes a file of n bytes in Dir: deflatable text, or random bytes that deflate badly.</summary>
+    Protected Function MakeFile(ByVal name As String, ByVal n As Integer, Optional ByVal random As Boolean = False) As String
+        Dim data(n - 1) As Byte
+        If random Then
+            Call New Random(n).NextBytes(data)
+        Else
+            For i As Integer = 0 To n - 1
+                data(i) = CByte(Asc("a"c) + i Mod 7)
+            Next
+        End If
+        Dim p As String = Path.Combine(Dir, name)
+        File.WriteAllBytes(p, data)
+        Return p
+    End Function
+
+    ''' <summary>The rows that sql selects from the open archive.</summary>
+    Protected Function Rows(ByVal sql As String) As List(Of Object())
+        Dim result As New List(Of Object())
+        Using cnx As New SQLiteConnection("Data Source=" & Main.sqlfar)
+            cnx.Open()
+            Using cmd As New SQLiteCommand(sql, cnx), rdr As SQLiteDataReader = cmd.ExecuteReader()
+                While rdr.Read()
+                    Dim row(rdr.FieldCount - 1) As Object
+                    rdr.GetValues(row)
+                    result.Add(row)
+                End While
+            End Using
+        End Using
+        Return result
+    End Function
+
+    ''' <summary>Clicks a button of Form1 as a user does: its tab is brought to the front first.</summary>
+    Protected Sub Press(ByVal b As Button)
+        Dim page As Control = b
+        While Not TypeOf page Is TabPage
+            page = page.Parent
+        End While
+        Main.TabControl1.SelectedTab = page
+        b.PerformClick()
+    End Sub
+
+    ''' <summary>Selects the items of list whose first column is one of names.</summary>
+    Protected Shared Sub SelectNames(ByVal list As ListView, ByVal ParamArray names As String())
+        For Each item As ListViewItem In list.Items
+            item.Selected = names.Contains(item.Text)
+        Next
+    End Sub
+End Class
