@@ -10,7 +10,7 @@ Imports System.IO.Compression
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private AppPath As String
+    Private AppPath As String = Environment.CurrentDirectory
 
     Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
@@ -327,7 +327,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
         Dim vv As String = ""
 
         If ListView1.SelectedItems.Count = 0 Then
@@ -346,6 +346,8 @@ Partial Public Class Form1
                 Dim total_size As Integer = 0
                 If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
                     dest_dir = FolderBrowserDialog1.SelectedPath
+                Else
+                    Exit Sub
                 End If
 
                 For Each lv_row In ListView1.SelectedItems

@@ -7,7 +7,7 @@ Partial Public Class Form1
 
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
 
-    Private Sub ExtractSelectedFilesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ExtractSelectedFilesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExtractSelectedFilesToolStripMenuItem.Click
         If ListView1.SelectedItems.Count = 0 Then
             MsgBox("Nothing Selected, Cannot Extract!", MsgBoxStyle.OkOnly, "Can't Extract When Nothing is Selected")
             Exit Sub
@@ -133,7 +133,7 @@ Partial Public Class Form1
         Return full
     End Function
 
-    Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
         Try
             TabControl1.TabPages.Item(0).Show()
             With OpenFileDialog1

@@ -102,14 +102,14 @@ Partial Public Class Form1
     End Sub
 
     '/ Create on AboutBox Form DiaLog
-    Private Sub AboutPofarToolStripMenuItem_Click(sender As System.Object, e As EventArgs)
+    Private Sub AboutPofarToolStripMenuItem_Click(sender As System.Object, e As EventArgs) Handles AboutPofarToolStripMenuItem.Click
         Dim frmAbout As New AboutBox()
         ' Show is non-modal, so each click opens another About window.
         frmAbout.Show()
     End Sub
 
     '/ Toolstrip Deletion 2 from control bar, traps phantom return vals.
-    Private Sub ToolStripButton4_Click(sender As System.Object, e As EventArgs)
+    Private Sub ToolStripButton4_Click(sender As System.Object, e As EventArgs) Handles ToolStripButton4.Click
 
         '' First Check to see if there is anythign in the listview box selected.
         If ListView1.SelectedItems.Count = 0 Then
@@ -179,7 +179,7 @@ Partial Public Class Form1
     End Sub
 
     '/ Delete Selection 1 From Right Click Menu, traps phantom return vals.
-    Private Sub DeleteSelecteToolStripMenuItem_Click(sender As System.Object, e As EventArgs)
+    Private Sub DeleteSelecteToolStripMenuItem_Click(sender As System.Object, e As EventArgs) Handles DeleteSelecteToolStripMenuItem.Click
         If ListView1.SelectedItems.Count = 0 Then
             MsgBox("Nothing Selected, Cannot Delete!", MsgBoxStyle.OkOnly, "Can't Delete When Nothing is Selected")
             Exit Sub
@@ -228,7 +228,7 @@ Partial Public Class Form1
     End Sub
 
     '/ Drag Drop Entries to SqlFar Explorer Box, traps Watson exceptions.
-    Private Sub ListView1_DragDrop(sender As Object, e As DragEventArgs)
+    Private Sub ListView1_DragDrop(sender As Object, e As DragEventArgs) Handles ListView1.DragDrop
         Try
             ' Is Nothing only catches an unset path. An empty string passes this check and reaches
             ' the drop form.
@@ -257,7 +257,7 @@ Partial Public Class Form1
     End Sub
 
     '/ Additionl Drag Drop Receptors, Passthru
-    Private Sub ListView1_DragEnter(sender As Object, e As DragEventArgs)
+    Private Sub ListView1_DragEnter(sender As Object, e As DragEventArgs) Handles ListView1.DragEnter
         Try
             ' The effect is set only for file drops. Any other data keeps the default effect, so
             ' it cannot be dropped.
@@ -271,7 +271,7 @@ Partial Public Class Form1
     End Sub
 
     ' Query a File By Filters On The Command Window, Traps Return Value From Phantom FIlter Attribute of SqlDbDataBinding.
-    Private Sub Button1_Click_1(sender As System.Object, e As EventArgs)
+    Private Sub Button1_Click_1(sender As System.Object, e As EventArgs) Handles Button1.Click
 
         ' First Clear The Window Section Entries.
         ListView2.Items.Clear()
@@ -368,7 +368,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button3_Click(sender As System.Object, e As EventArgs)
+    Private Sub Button3_Click(sender As System.Object, e As EventArgs) Handles Button3.Click
         Try
             ' Failures while showing the history window, including an unset history_obj, end in
             ' message 1029.

@@ -7,7 +7,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     'This button is used to quick fetch history tables
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         'Check for a valid query, non-object
         If sqlfar = Nothing Then
             MsgBox("A File Must Be Open (Loaded) In Order To Query A File's History", MsgBoxStyle.OkOnly, "No File Loaded Error")
@@ -81,7 +81,7 @@ Partial Public Class Form1
         Next
     End Sub
     'Menu Item is responsible for opening a sqlfar
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         Try
             'Before a new sqlfar is opened, clear everything out to make sure that
             'There is no erroneous information left in in the last open sqlfar
@@ -112,7 +112,7 @@ Partial Public Class Form1
     '''''''''''''
 
     'This routine handles adding files to an existing sqlfar database file
-    Private Sub AddToThisPofarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AddToThisPofarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddToThisPofarToolStripMenuItem.Click
         Try
             ' Before adding anything to sqlfar, check to make sure there is an open file
             ' if the current sqlfar variable is set to nothing then there is nothing open
@@ -134,7 +134,7 @@ Partial Public Class Form1
 
     End Sub
     'Deals with deleting out users selected file. Text version of this functionality = on main file listview
-    Private Sub DeleteSelectedFromThisPofarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DeleteSelectedFromThisPofarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteSelectedFromThisPofarToolStripMenuItem.Click
         'Before deleting something from SqlFar, check if there is anything in the listview control
         'if nothing selected in listview, exit
         If ListView1.SelectedItems.Count = 0 Then MsgBox("Nothing Selected, Cannot Delete!", , "Can't Delete When Nothing is Selected") : Exit Sub
@@ -196,7 +196,7 @@ Partial Public Class Form1
         open_sqlfar(sqlfar)
     End Sub
     'This is used to extract all files selected by the user
-    Private Sub ExtractSelectedFilesFromThisPofarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExtractSelectedFilesFromThisPofarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExtractSelectedFilesFromThisPofarToolStripMenuItem.Click
         'Check to see if users selected anytihng in the sqlfar listview
         If ListView1.SelectedItems.Count = 0 Then MsgBox("Nothing Selected, Cannot Extract!", , "Can't Extract When Nothing is Selected") : Exit Sub
         TabControl1.TabPages(0).Show()
@@ -339,11 +339,11 @@ Partial Public Class Form1
         Return target
     End Function
 
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Me.Close()
     End Sub
     'This handles displaying the actual history user interface
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Try
             history_obj.Show()
         Catch exc As Exception
@@ -352,7 +352,7 @@ Partial Public Class Form1
 
     End Sub
     'This handles querying the history table
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         'Before querying the history table, make sure there is text thats a query in the textbox
         'if not display an error message
         ListView3.Items.Clear()

@@ -7,7 +7,7 @@ Imports System.Data.SQLite
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub ExtractSelectedFilesToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExtractSelectedFilesToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExtractSelectedFilesToolStripMenuItem1.Click
         Dim selectedItem As ListViewItem
         Dim dest_dir As String = Nothing
         If ListView2.SelectedItems.Count = 0 Then
@@ -150,7 +150,7 @@ Partial Public Class Form1
         Return target
     End Function
 
-    Private Sub DeleteSelectedFilesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DeleteSelectedFilesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteSelectedFilesToolStripMenuItem.Click
         Dim selecteditm As ListViewItem
 
         If ListView2.SelectedItems.Count = 0 Then
@@ -214,17 +214,17 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Dim hhelp1 As New HistoryHelp
         hhelp1.Show()
 
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim hhelp1 As New FileQueryHelp
         hhelp1.Show()
     End Sub
-    Private Sub ShowHelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowHelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowHelpToolStripMenuItem.Click
         Try
             ' Opens the help file from the install folder with its associated viewer; a missing
             ' file or viewer ends in the message below.
@@ -235,7 +235,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click
         Try
             System.Diagnostics.Process.Start(Install_Dir + "\SqlFarHelp.CHM")
 

@@ -15,13 +15,30 @@ Partial Public Class Form1
     Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
 
     ''' <summary>
+    ''' Creates the query History window. Showing it once runs its Load, which reads history.xml
+    ''' from History_Dir; it then stays hidden until a History button shows it.
+    ''' </summary>
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        history_obj = New History
+        history_obj.Show()
+        history_obj.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' Saves the query history to history.xml, so that the next run loads it back.
+    ''' </summary>
+    Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        history_obj.flush_history()
+    End Sub
+
+    ''' <summary>
     ''' Creates a new archive at a path the user picks. It builds the htoc catalogue (only for a
     ''' file that did not exist), then the attributes and history tables, then one history row
     ''' describing the creation. The table and insert steps each have their own Try, so one failing
     ''' step still lets the later ones run. A failure before them goes to the outer Catch (1003) and
     ''' leaves sqlfar unchanged.
     ''' </summary>
-    Private Sub AddFilesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub AddFilesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddFilesToolStripMenuItem.Click
         Try
             Me.TabControl1.TabPages(0).Show()
             Me.ToolStripStatusLabel1.Text = "Creating New Sqlfar..."
@@ -204,7 +221,7 @@ Partial Public Class Form1
     ''' Same steps as AddFilesToolStripMenuItem_Click, but with error codes 1007 to 1010. A change
     ''' to the schema or to the history row has to be made in both handlers.
     ''' </summary>
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         Try
             Me.TabControl1.TabPages(0).Show()
             Me.ToolStripStatusLabel1.Text = "Creating New Sqlfar..."
@@ -354,7 +371,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         Me.ToolStripStatusLabel1.Text = "Trying To Add Files..."
 
         Try

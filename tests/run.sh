@@ -5,4 +5,4 @@ cd "$(dirname "$0")/.."
 dotnet build tests/SqlFar.Tests -c Release
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 MONO_IOMAP=all timeout 900 xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-    tests/SqlFar.Tests/bin/Release/net48/SqlFar.Tests.dll -parallel none
+    tests/SqlFar.Tests/bin/Release/net48/SqlFar.Tests.dll -parallel none -noshadow
