@@ -117,7 +117,7 @@ Public MustInherit Class UiTest
         Return Main.sqlfar
     End Function
 
-    ''' <summary>Writes a file of n bytes in Dir: deflatable text, or random bytes that deflate badly.</summary>
+    ''' <summary>Writes a file of n bytes in Dir/in: deflatable text, or random bytes that deflate badly.</summary>
     Protected Function MakeFile(ByVal name As String, ByVal n As Integer, Optional ByVal random As Boolean = False) As String
         Dim data(n - 1) As Byte
         If random Then
@@ -127,7 +127,8 @@ Public MustInherit Class UiTest
                 data(i) = CByte(Asc("a"c) + i Mod 7)
             Next
         End If
-        Dim p As String = Path.Combine(Dir, name)
+        Dim p As String = Path.Combine(Dir, "in", name)
+        Directory.CreateDirectory(Path.GetDirectoryName(p))
         File.WriteAllBytes(p, data)
         Return p
     End Function
