@@ -352,10 +352,10 @@ Partial Public Class Form1
 
                 For Each lv_row In ListView1.SelectedItems
                     Dim lv_key As String = Nothing
-                    ' Subitem 13 is expected to hold the row uid. ListViewSubItem.ToString wraps
-                    ' the text as "ListViewSubItem: {42}", and the two Replace calls strip the
-                    ' wrapper to leave "42" for the @uid lookup.
-                    Dim lv_key2 As String = lv_row.SubItems(13).ToString
+                    ' Subitem 13 is expected to hold the row uid. Its Text is read, since
+                    ' ListViewSubItem.ToString is "ListViewSubItem: {42}" on .NET but "ListViewSubItem
+                    ' {0}" under Mono; the two Replace calls leave a bare "42" as it is.
+                    Dim lv_key2 As String = lv_row.SubItems(13).Text
                     lv_key = Microsoft.VisualBasic.Replace(lv_key2, "}", "")
                     lv_key2 = Microsoft.VisualBasic.Replace(lv_key, "ListViewSubItem: {", "")
                     Dim row_id = lv_row.Text.ToString

@@ -26,10 +26,10 @@ Partial Public Class Form1
         z = ListView1.SelectedItems()
         For Each x In z
             Dim n As String = Nothing
-            ' SubItem.ToString yields "ListViewSubItem: {text}", so the two Replace calls below
-            ' strip that wrapper to recover the bare uid. Index 13 must stay the uid column that
-            ' open_sqlfar adds last.
-            Dim s As String = x.SubItems(13).ToString
+            ' The uid is the subitem's Text (its ToString differs between .NET and Mono); the two
+            ' Replace calls below leave that bare uid as it is. Index 13 must stay the uid column
+            ' that open_sqlfar adds last.
+            Dim s As String = x.SubItems(13).Text
             Dim n1 As String = Nothing
             n = Replace(s, "}", "")
             n1 = Replace(n, "ListViewSubItem: {", "")

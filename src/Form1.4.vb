@@ -145,10 +145,10 @@ Partial Public Class Form1
                 sfilename = Nothing
                 sfilename = lb1.Text.ToString
                 EndString = Nothing
-                ' ListViewSubItem.ToString gives text in the form "ListViewSubItem: {abc}", so the
-                ' two Replace calls strip that wrapper and leave "abc" as the uid. Any "}" inside
-                ' the uid text itself is removed as well.
-                suid = lb1.SubItems.Item(13).ToString
+                ' The subitem's Text is the uid ("abc"); its ToString differs between .NET and Mono.
+                ' The two Replace calls strip a "ListViewSubItem: {abc}" wrapper, of which the Text
+                ' has none. Any "}" inside the uid text itself is removed as well.
+                suid = lb1.SubItems.Item(13).Text
                 EndString = Replace(suid, "}", "")
                 suid = Replace(EndString, "ListViewSubItem: {", "")
 
@@ -200,7 +200,7 @@ Partial Public Class Form1
                 sfilename = Nothing
                 sfilename = lb1.Text.ToString
                 EndString = Nothing
-                suid = lb1.SubItems.Item(13).ToString
+                suid = lb1.SubItems.Item(13).Text
                 EndString = Replace(suid, "}", "")
                 suid = Replace(EndString, "ListViewSubItem: {", "")
 
@@ -355,10 +355,10 @@ Partial Public Class Form1
             Next
             ' End Try for add to Listview
         Catch ex As SQLiteException
-            ' This takes the line after the first CR of the exception text, so the text must have
-            ' at least two lines. With "line one" CR LF "no such column: x", element 1 is LF "no
-            ' such column: x". The trim then removes that leading LF.
-            Dim read_error() As String = ex.ToString.Split(Chr(13))
+            ' This takes the line after the first LF of the exception text, so the text must have
+            ' at least two lines. With "line one" CR LF "no such column: x" (LF alone under Mono),
+            ' element 1 is "no such column: x". The trims remove any CR or LF left around it.
+            Dim read_error() As String = ex.ToString.Split(Chr(10))
             Dim sexit As String = read_error(1)
             Dim brevitie As String = sexit.TrimStart(Chr(13))
 

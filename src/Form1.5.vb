@@ -164,9 +164,9 @@ Partial Public Class Form1
                 'info remanded needed to do queries against the database
                 Dim scleanIt As String = Nothing
                 ' Column 13 holds the hidden uid, so every row in ListView1 needs at least 14
-                ' subitems. ToString on a subitem gives "ListViewSubItem: {value}", and the
-                ' two replaces below strip that wrapper to leave the bare uid.
-                Dim sresult As String = itemr.SubItems(13).ToString
+                ' subitems. Its Text is the bare uid (ToString differs between .NET and Mono),
+                ' which the two replaces below leave as it is.
+                Dim sresult As String = itemr.SubItems(13).Text
                 scleanIt = Replace(sresult, "}", "")
                 sresult = Replace(scleanIt, "ListViewSubItem: {", "")
                 Try
@@ -220,9 +220,8 @@ Partial Public Class Form1
             ' Exact Same Piece of Code Seen Earlier, it just basically deals with
             ' saleplay items stored in the listview control, used to do lookups against database
             Dim scleanIt As String = Nothing
-            ' Same uid unwrapping as in the delete handler; "ListViewSubItem: {42}" becomes
-            ' "42".
-            Dim sresult As String = item.SubItems(13).ToString
+            ' Same uid reading as in the delete handler: the Text "42" stays "42".
+            Dim sresult As String = item.SubItems(13).Text
 
             'Deal With Replacing Content From The Listview that Is
             'Residual and Not Needed When Grabbing Actual Value
@@ -409,9 +408,9 @@ Partial Public Class Form1
             Next
         Catch seqlex As SQLiteException
             Dim strse As String = seqlex.ToString()
-            ' The text after the first carriage return holds the SQLite message, and it is
+            ' The text after the first line feed holds the SQLite message, and it is
             ' appended under the user's query so they can correct it.
-            Dim strsp As String() = strse.Split(vbCr)
+            Dim strsp As String() = strse.Split(vbLf)
             Dim str2 As String = strsp(1)
             Dim str3 As String = str2.TrimStart(vbCr)
             str3 = str3.Trim(vbCrLf.ToCharArray())

@@ -33,9 +33,9 @@ Partial Public Class Form1
             Dim e2 As String = Nothing
             Dim sub_I As String
             numSubItems = selectedItem.Index
-            ' Column 13 holds the uid, but SubItem.ToString yields "ListViewSubItem: {text}", so
-            ' the wrapper is stripped below to get the bare text.
-            sub_I = selectedItem.SubItems(13).ToString()
+            ' Column 13 holds the uid, read as the subitem's Text since its ToString differs
+            ' between .NET and Mono; the stripping below leaves that bare text as it is.
+            sub_I = selectedItem.SubItems(13).Text
             e2 = Replace(sub_I, "}", "")
             sub_I = Replace(e2, "ListViewSubItem: {", "")
 
@@ -138,9 +138,9 @@ Partial Public Class Form1
     End Sub
 
     Private Function ResolveExtractPath(ByVal baseDir As String, ByVal name As String) As String
-        Dim root As String = System.IO.Path.GetFullPath(baseDir).TrimEnd("\"c, "/"c) & "\"
-        ' Normalises the base to end in exactly one backslash, so "C:\out" is not accepted as a
-        ' prefix of "C:\output\x".
+        Dim root As String = System.IO.Path.GetFullPath(baseDir).TrimEnd("\"c, "/"c) & System.IO.Path.DirectorySeparatorChar
+        ' Normalises the base to end in exactly one separator (a backslash on Windows), so "C:\out"
+        ' is not accepted as a prefix of "C:\output\x".
         Dim target As String = System.IO.Path.GetFullPath(baseDir & "\" & name)
         ' A stored name such as "..\x.txt" under "C:\out" resolves to "C:\x.txt" and is rejected;
         ' the throw lands in the caller's per-file Catch, so the other files still extract.
@@ -180,7 +180,7 @@ Partial Public Class Form1
                     Dim sub_I As String
                     ' Same column 13 uid extraction as in extract; here the match is exact (=),
                     ' not LIKE.
-                    sub_I = selecteditm.SubItems(13).ToString()
+                    sub_I = selecteditm.SubItems(13).Text
                     e2 = Replace(sub_I, "}", "")
                     sub_I = Replace(e2, "ListViewSubItem: {", "")
 
