@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class AddTests
     Inherits UiTest
 
@@ -54,7 +52,7 @@ Public Class AddTests
     Public Sub AFileThatDeflatesBiggerIsStoredRaw()
         NewArchive("noise")
         Dim noise As String = MakeFile("noise.bin", 2000, random:=True)
-        Answer(Sub() Main.insert_farray({noise}, True))
+        Store(True, noise)
 
         Dim row = Rows("SELECT is_compressed, zip_size, payload FROM htoc").Single()
         Assert.Equal("False", row(0))
@@ -68,9 +66,5 @@ Public Class AddTests
         Answer(Sub() Main.insert_farray({MakeFile("a.txt", 5)}, False))
         Assert.Null(Window(Of SqlFar.AddFiles)())
         Assert.Equal({"Please Open or Create a Sqlfar before adding files", "Please Create or Open an SqlFar Archive, Before Adding Files"}, Shown)
-    End Sub
-
-    Private Shared Sub Raise(ByVal list As ListView, ByVal method As String, ByVal e As DragEventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(list, {e})
     End Sub
 End Class

@@ -79,15 +79,17 @@ Public MustInherit Class UiTest
         Return Function()
                    Dim form As Form = Field(dlg, "form")
                    If form Is Nothing OrElse Not form.Visible Then Return False
+                   Dim button As String = "cancelButton"
                    If path Is Nothing Then
-                       DirectCast(Field(dlg, "cancelButton"), Button).PerformClick()
                    ElseIf TypeOf dlg Is FolderBrowserDialog Then
                        DirectCast(dlg, FolderBrowserDialog).SelectedPath = path
-                       DirectCast(Field(dlg, "okButton"), Button).PerformClick()
+                       button = "okButton"
                    Else
                        DirectCast(Field(dlg, "fileNameComboBox"), ComboBox).Text = path
-                       DirectCast(Field(dlg, "openSaveButton"), Button).PerformClick()
+                       button = "openSaveButton"
                    End If
+                   ' Clicked once the tick is over, so that the timer answers a box the click opens.
+                   form.BeginInvoke(New Action(AddressOf DirectCast(Field(dlg, button), Button).PerformClick))
                    Return True
                End Function
     End Function
@@ -150,13 +152,29 @@ Public MustInherit Class UiTest
     End Function
 
     ''' <summary>Clicks a button of Form1 as a user does: its tab is brought to the front first.</summary>
-    Protected Sub Press(ByVal b As Button)
+    Protected Shared Sub Press(ByVal b As Button)
         Dim page As Control = b
         While Not TypeOf page Is TabPage
             page = page.Parent
         End While
-        Main.TabControl1.SelectedTab = page
+        DirectCast(page.Parent, TabControl).SelectedTab = page
         b.PerformClick()
+    End Sub
+
+    ''' <summary>Raises an event of control through its protected On method, as Windows Forms does.</summary>
+    Protected Shared Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {e})
+    End Sub
+
+    ''' <summary>Stores files in the open archive through insert_farray, as the add windows do.</summary>
+    Protected Sub Store(ByVal compress As Boolean, ByVal ParamArray files As String())
+        Answer(Sub() Main.insert_farray(files, compress))
+    End Sub
+
+    ''' <summary>Runs the file query typed in TextBox1 of Form1.</summary>
+    Protected Sub FindFiles(ByVal query As String)
+        Main.TextBox1.Text = query
+        Answer(Sub() Press(Main.Button1))
     End Sub
 
     ''' <summary>Selects the items of list whose first column is one of names.</summary>
