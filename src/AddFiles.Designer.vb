@@ -49,7 +49,7 @@ Partial Class AddFiles
         Me.Button1.BackColor = System.Drawing.Color.Khaki
         Me.Button1.Location = New System.Drawing.Point(12, 207)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(150, 23)
+        Me.Button1.Size = New System.Drawing.Size(150, 25)
         Me.Button1.TabIndex = 1
         Me.Button1.Text = "Choose Files..."
         Me.Button1.UseVisualStyleBackColor = False
@@ -59,7 +59,7 @@ Partial Class AddFiles
         Me.CheckBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.CheckBox1.Location = New System.Drawing.Point(180, 207)
         Me.CheckBox1.Name = "CheckBox1"
-        Me.CheckBox1.Size = New System.Drawing.Size(160, 23)
+        Me.CheckBox1.Size = New System.Drawing.Size(160, 25)
         Me.CheckBox1.TabIndex = 2
         Me.CheckBox1.Text = "Compress Files"
         '
@@ -69,7 +69,7 @@ Partial Class AddFiles
         Me.Button2.BackColor = System.Drawing.Color.Lime
         Me.Button2.Location = New System.Drawing.Point(12, 237)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(150, 23)
+        Me.Button2.Size = New System.Drawing.Size(150, 25)
         Me.Button2.TabIndex = 3
         Me.Button2.Text = "Add Files"
         Me.Button2.UseVisualStyleBackColor = False
@@ -81,7 +81,7 @@ Partial Class AddFiles
         Me.Button3.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Button3.Location = New System.Drawing.Point(365, 237)
         Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(150, 23)
+        Me.Button3.Size = New System.Drawing.Size(150, 25)
         Me.Button3.TabIndex = 4
         Me.Button3.Text = "Cancel"
         Me.Button3.UseVisualStyleBackColor = False

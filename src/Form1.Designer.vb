@@ -500,7 +500,7 @@ Partial Class Form1
         '
         Me.Button2.Location = New System.Drawing.Point(7, 30)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(156, 23)
+        Me.Button2.Size = New System.Drawing.Size(156, 25)
         Me.Button2.TabIndex = 2
         Me.Button2.Text = "Quick Fetch!"
         Me.Button2.UseVisualStyleBackColor = True

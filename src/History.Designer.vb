@@ -53,7 +53,7 @@ Partial Class History
         Me.Button1.ForeColor = System.Drawing.Color.White
         Me.Button1.Location = New System.Drawing.Point(37, 203)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(193, 23)
+        Me.Button1.Size = New System.Drawing.Size(193, 25)
         Me.Button1.TabIndex = 1
         Me.Button1.Text = "Add Selected To File Query"
         Me.Button1.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -66,7 +66,7 @@ Partial Class History
         Me.Button2.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Button2.Location = New System.Drawing.Point(460, 237)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(130, 23)
+        Me.Button2.Size = New System.Drawing.Size(130, 25)
         Me.Button2.TabIndex = 2
         Me.Button2.Text = "Exit"
         Me.Button2.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -78,7 +78,7 @@ Partial Class History
         Me.Button3.BackColor = System.Drawing.Color.Khaki
         Me.Button3.Location = New System.Drawing.Point(236, 203)
         Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(218, 23)
+        Me.Button3.Size = New System.Drawing.Size(218, 25)
         Me.Button3.TabIndex = 3
         Me.Button3.Text = "Add Selected To History Query"
         Me.Button3.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -90,7 +90,7 @@ Partial Class History
         Me.Button4.BackColor = System.Drawing.Color.Orchid
         Me.Button4.Location = New System.Drawing.Point(460, 203)
         Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(130, 23)
+        Me.Button4.Size = New System.Drawing.Size(130, 25)
         Me.Button4.TabIndex = 4
         Me.Button4.Text = "Delete Selected"
         Me.Button4.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -102,7 +102,7 @@ Partial Class History
         Me.Button5.BackColor = System.Drawing.Color.Lime
         Me.Button5.Location = New System.Drawing.Point(37, 237)
         Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(193, 23)
+        Me.Button5.Size = New System.Drawing.Size(193, 25)
         Me.Button5.TabIndex = 5
         Me.Button5.Text = "Save History To File"
         Me.Button5.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -114,7 +114,7 @@ Partial Class History
         Me.Button6.BackColor = System.Drawing.Color.Aqua
         Me.Button6.Location = New System.Drawing.Point(236, 236)
         Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(218, 23)
+        Me.Button6.Size = New System.Drawing.Size(218, 25)
         Me.Button6.TabIndex = 6
         Me.Button6.Text = "Load Custom History From File"
         Me.Button6.TextAlign = System.Drawing.ContentAlignment.TopCenter
