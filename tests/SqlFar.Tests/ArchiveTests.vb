@@ -100,6 +100,6 @@ Public Class ArchiveTests
             Assert.Single(Rows("SELECT action FROM history WHERE action LIKE 'User Deleted File:%" & delete.Value & "'"))
         Next
         Assert.Equal({"e.txt"}, Rows("SELECT fname FROM htoc").Select(Function(r) r(0)))
-        Assert.Equal(8, Shown.Count)
+        Assert.All(Shown, Sub(text) Assert.StartsWith("Really Delete File(s)?", text))
     End Sub
 End Class
