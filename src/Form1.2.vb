@@ -61,9 +61,9 @@ Partial Public Class Form1
                         sqlobj = New Sqlfar_Obj(sfile)
 
 
+                        Dim sqlcnx As New SQLiteConnection
                         Try
                             Dim cnstring As String = "Data Source=" & sqlfarpath & ";Version=3;New=False;Compress=False;"
-                            Dim sqlcnx As New SQLiteConnection
                             sqlcnx.ConnectionString = cnstring
                             Dim ins As Object = "INSERT INTO " & row_id & "(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
                             Dim cmd As New SQLiteCommand(ins, sqlcnx)
@@ -88,6 +88,7 @@ Partial Public Class Form1
                             ToolStripStatusLabel1.Text = "Finshed Adding File UnCompressed: " & short_name
 
                         Catch ex As Exception
+                            sqlcnx.Close()
                             ' Each file has its own handler, so one failing file does not stop the
                             ' rest of the batch.
                             MsgBox("Error: 1013, Error Adding File Uncompressed ", MsgBoxStyle.OkOnly, "SqlFar Error")
@@ -182,9 +183,9 @@ Partial Public Class Form1
                             sqlobj.is_compressed = False
                             sqlobj.zip_size = 0
 
+                            Dim sqlcnx As New SQLiteConnection
                             Try
                                 Dim cnstring As String = "Data Source=" & sqlfarpath & ";Version=3;New=False;Compress=False;"
-                                Dim sqlcnx As New SQLiteConnection
                                 sqlcnx.ConnectionString = cnstring
                                 Dim ins As Object = "INSERT INTO " & row_id & "(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
                                 Dim cmd As New SQLiteCommand(ins, sqlcnx)
@@ -207,6 +208,7 @@ Partial Public Class Form1
                                 ToolStripStatusLabel1.Text = "Finshed Adding File Uncompressed (Compression Failed): " & short_name
 
                             Catch ex As Exception
+                                sqlcnx.Close()
                                 MsgBox("Error: 1014, Error Adding File Uncompressed When Compression Failed ", MsgBoxStyle.OkOnly, "SqlFar Error")
                             End Try
                         Else
@@ -219,9 +221,9 @@ Partial Public Class Form1
                             sqlobj.zip_size = total_size
 
 
+                            Dim sqlcnx As New SQLiteConnection
                             Try
                                 Dim cnstring As String = "Data Source=" & sqlfarpath & ";Version=3;New=False;Compress=False;"
-                                Dim sqlcnx As New SQLiteConnection
                                 sqlcnx.ConnectionString = cnstring
                                 Dim ins As Object = "INSERT INTO " & row_id & "(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
                                 Dim cmd As New SQLiteCommand(ins, sqlcnx)
@@ -242,6 +244,7 @@ Partial Public Class Form1
                                 ToolStripStatusLabel1.Text = "Finshed Adding File Compresed: " & short_name
 
                             Catch ex As Exception
+                                sqlcnx.Close()
                                 MsgBox("Error: 1015, Error Adding File Compressed ", MsgBoxStyle.OkOnly, "SqlFar Error")
                             End Try
 
@@ -362,10 +365,10 @@ Partial Public Class Form1
                     Dim short_name As String = ""
                     Dim compress_flag As String = ""
                     Dim image As Byte() = Nothing
+                    Dim sqlcnx As New SQLiteConnection
                     Try
                         vv = row_id.ToString
                         Dim cmd As New SQLiteCommand
-                        Dim sqlcnx As New SQLiteConnection
                         sqlcnx.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
                         Dim qrow As SQLiteDataReader
                         sqlcnx.Open()
@@ -447,6 +450,7 @@ Partial Public Class Form1
                         ToolStripStatusLabel1.Text = "Extract Success of Filename: " & vv
 
                     Catch ex As Exception
+                        sqlcnx.Close()
                         update_hist("Error While Trying to Extract File (Possibly No Privilages):" & vv)
                         MsgBox("Error: 1017, Error While Extracting Files (You Probably Do Not Have Write Privilages to the Destination Directory)", MsgBoxStyle.OkOnly, "SqlFar Error")
                     End Try

@@ -37,10 +37,10 @@ Partial Public Class Form1
             Dim fname As String = ""
             Dim is_comp As String = ""
             Dim payload As Byte() = Nothing
+            Dim myConnection = New SQLiteConnection
             Try
                 Dim infile As String = indat.ToString
                 Dim myCommand As New SQLiteCommand
-                Dim myConnection = New SQLiteConnection
                 myConnection.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
                 myConnection.Open()
                 update_hist("Attempting to Extract Filename: " & infile)
@@ -102,6 +102,7 @@ Partial Public Class Form1
                 update_hist("Extract Success of Filename: " & fname)
                 ToolStripStatusLabel1.Text = "Extract Success of Filename: " & fname
             Catch ex As Exception
+                myConnection.Close()
                 ' fname is still "" here if the failure happened before the row was read.
                 update_hist("Error While Trying to Extract File (Possibly No Privilages):" & fname.ToString)
                 MsgBox("Error: 1018, Error While Extracting Files From Context Menu (You Probably Do Not Have Write Privilages to the Destination Directory) ", MsgBoxStyle.OkOnly, "SqlFar Error")
@@ -163,9 +164,9 @@ Partial Public Class Form1
     ''' </summary>
     Private Function get_init()
         Dim returns As String = Nothing
+        Dim myConnection = New SQLiteConnection
         Try
             Dim myCommand As New SQLiteCommand
-            Dim myConnection = New SQLiteConnection
             myConnection.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
             myConnection.Open()
             myCommand = myConnection.CreateCommand
@@ -180,6 +181,7 @@ Partial Public Class Form1
             End With
             myConnection.Close()
         Catch ex As Exception
+            myConnection.Close()
             MsgBox("Error: 1020, Error During Initialization " & vbCrLf & "[This Does Not Look Like an SqlFar Archive!]", MsgBoxStyle.OkOnly, "Not An SqlFar Archive Error!")
 
         End Try
@@ -203,11 +205,12 @@ Partial Public Class Form1
         Dim inday As FileInfo = New FileInfo(infile)
         ListBox1.Items.Clear()
         Dim tfile_count As Integer = 0
-        Dim fsize As Integer = inday.Length
+        Dim fsize As Long = inday.Length
         Dim compc As Integer = 0
         Dim uncompc As Integer = 0
         Dim encryptc As Integer = 0
         Dim unencryptc As Integer = 0
+        Dim myConnection = New SQLiteConnection
         Try
             Me.Text = "Sqlfar: " & sqlfar.ToString
             ListView1.Items.Clear()
@@ -218,7 +221,6 @@ Partial Public Class Form1
             update_hist("Loaded SqlFar...")
             ToolStripStatusLabel1.Text = "Loaded SqlFar..."
             Dim myCommand As New SQLiteCommand
-            Dim myConnection = New SQLiteConnection
             myConnection.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
             myConnection.Open()
             myCommand = myConnection.CreateCommand
@@ -291,6 +293,7 @@ Partial Public Class Form1
                 element.Width = -2
             Next
         Catch ex As Exception
+            myConnection.Close()
             MsgBox("Error: 1022, Error Displaying SqlFar Initialization ", MsgBoxStyle.OkOnly, "SqlFar Error")
         End Try
     End Sub
@@ -301,11 +304,11 @@ Partial Public Class Form1
     ''' opens its own connection for each call, so every entry is written on its own.
     ''' </summary>
     Private Sub update_hist(ByVal indat As String)
+        Dim myConnection = New SQLiteConnection
         Try
             Dim dtg As DateTime = Now()
             Dim tdat As String
             Dim myCommand As New SQLiteCommand
-            Dim myConnection = New SQLiteConnection
             Dim RetCode As SQLiteErrorCode
             tdat = indat
 
@@ -343,6 +346,7 @@ Partial Public Class Form1
             myConnection.Close()
             ToolStripStatusLabel1.Text = "Updating History Table..."
         Catch ex As Exception
+            myConnection.Close()
             ' Any failure shows a dialog. When extracting many files, this can appear once for
             ' every logged step that fails.
             MsgBox("Error: 1023, Error While Updating History ", MsgBoxStyle.OkOnly, "SqlFar Error")

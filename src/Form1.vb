@@ -133,6 +133,7 @@ Partial Public Class Form1
                     myconnection_sfr.Close()
 
                 Catch ex As Exception
+                    myconnection_sfr.Close()
                     MsgBox("Error: 1004, Create Table ERROR While Creating Attributes", MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
                 Try
@@ -156,6 +157,7 @@ Partial Public Class Form1
                     myconnection_sfr.Close()
 
                 Catch ex As Exception
+                    myconnection_sfr.Close()
                     MsgBox("Error: 1005, Create Table ERROR While Creating History Table", MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
                 ' mydtg is stored through Date.ToString(), which follows the current culture. The
@@ -174,10 +176,10 @@ Partial Public Class Form1
                 ' Size.ToString gives text such as "{Width=1920, Height=1080}".
                 Dim my_screenxy As String = My.Computer.Screen.Bounds.Size.ToString
                 Dim my_username As String = Environment.UserName
+                Dim myconnection_sfr_insert As New SQLiteConnection
                 Try
                     Dim my_recorded_time As String = System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
                     Dim mycommand_sfr_insert As New SQLiteCommand
-                    Dim myconnection_sfr_insert As New SQLiteConnection
                     Dim my_valid_insert As SQLiteErrorCode
                     ' The insert uses its own connection, opened after the table steps have closed
                     ' theirs.
@@ -200,14 +202,15 @@ Partial Public Class Form1
                     myconnection_sfr_insert.Close()
 
                 Catch ex As Exception
+                    myconnection_sfr_insert.Close()
                     ' Unlike the other messages, this one appends the full exception text.
                     MsgBox("Error: 1006, Initial Insert Error" + ex.ToString, MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
 
+            Else
+                ' A cancelled dialog leaves the open archive, the title and the lists as they are.
+                Exit Sub
             End If
-            ' This also runs when the dialog is cancelled. sqlfar_name is still "", so sqlfar
-            ' becomes "", the title is cleared and the status still reads "Sqlfar Created...". VB
-            ' treats "" = Nothing as True, so adding files stays blocked afterwards.
             sqlfar = sqlfar_name
             Me.Text = sqlfar_name.ToString
             Me.ToolStripStatusLabel1.Text = "Sqlfar Created..."
@@ -302,6 +305,7 @@ Partial Public Class Form1
                     myconnection_sfr.Close()
 
                 Catch ex As Exception
+                    myconnection_sfr.Close()
                     MsgBox("Error: 1008, Error Creating Attributes From Toolbar ", MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
                 Try
@@ -325,6 +329,7 @@ Partial Public Class Form1
                     myconnection_sfr.Close()
 
                 Catch ex As Exception
+                    myconnection_sfr.Close()
                     MsgBox("Error: 1009, Error Creating History From Toolbar ", MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
                 Dim mydtg As Date = Now()
@@ -336,10 +341,10 @@ Partial Public Class Form1
                 Dim my_hostname As String = My.Computer.Name.ToString
                 Dim my_screenxy As String = My.Computer.Screen.Bounds.Size.ToString
                 Dim my_username As String = Environment.UserName
+                Dim myconnection_sfr_insert As New SQLiteConnection
                 Try
                     Dim my_recorded_time As String = System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
                     Dim mycommand_sfr_insert As New SQLiteCommand
-                    Dim myconnection_sfr_insert As New SQLiteConnection
                     Dim my_valid_insert As SQLiteErrorCode
                     myconnection_sfr_insert.ConnectionString = "Data Source=" + sqlfar_name + ";Version=3;New=False;Compress=False;"
                     myconnection_sfr_insert.Open()
@@ -358,11 +363,13 @@ Partial Public Class Form1
                     myconnection_sfr_insert.Close()
 
                 Catch ex As Exception
+                    myconnection_sfr_insert.Close()
                     MsgBox("Error: 1010, Error Performing Initial History Insert From Toolbar ", MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
 
+            Else
+                Exit Sub
             End If
-            ' Also runs on cancel, leaving sqlfar as "" with the status still saying created.
             sqlfar = sqlfar_name
             Me.Text = sqlfar_name.ToString
             Me.ToolStripStatusLabel1.Text = "Sqlfar Created..."

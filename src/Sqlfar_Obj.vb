@@ -12,7 +12,7 @@ Public Class Sqlfar_Obj
     Private _is_encrypted As Boolean
     Private _is_ro As Boolean
     Private _ro_key As String
-    Private _size As Integer
+    Private _size As Long
     Private _zip_size As Integer
     Private _a_time As DateTime
     Private _m_time As DateTime
@@ -153,11 +153,11 @@ Public Class Sqlfar_Obj
         End Set
     End Property
 
-    Public Property size() As Integer
+    Public Property size() As Long
         Get
             Return _size
         End Get
-        Set(ByVal value As Integer)
+        Set(ByVal value As Long)
             _size = Value
         End Set
     End Property
@@ -221,8 +221,7 @@ Public Class Sqlfar_Obj
             Me.is_compressed = False
             Me.is_encrypted = False
             Me.is_ro = False
-            ' Local times. These do not throw for a missing file, so a failure at the Length read
-            ' below leaves them set but size and every later field unset.
+            ' Local times. These do not throw for a missing file; the Length read below does.
             Me.m_time = fifo.LastWriteTime
             Me.c_time = fifo.CreationTime
             Me.a_time = fifo.LastAccessTime
@@ -231,8 +230,8 @@ Public Class Sqlfar_Obj
             ' against its own text.
             Me.out_dir = "Not Used"
             Me.short_fname = fifo.Name
-            ' Length is a Long narrowed into an Integer, so sizes above Integer.MaxValue bytes do
-            ' not fit; a missing file throws here.
+            ' Length is a Long, so sizes above Integer.MaxValue bytes fit; a missing file throws
+            ' here.
             Me.size = fifo.Length
             Me.zip_size = 0
             Me.username = System.Environment.UserName
@@ -242,9 +241,9 @@ Public Class Sqlfar_Obj
             Me.hostname = Environment.MachineName
             Me.osver = Environment.OSVersion.ToString
         Catch ex As Exception
-            ' Shows a box instead of rethrowing, so the caller still gets an object, possibly
-            ' partly filled, with no sign that it failed.
+            ' Shows a box, then rethrows, so the caller gets no partly filled object.
             MsgBox("Error: 4001, Error While Creating New SqlFar Object", MsgBoxStyle.OkOnly, "SqlFar Error")
+            Throw
         End Try
     End Sub
 End Class

@@ -11,6 +11,10 @@ Public Class ArchiveTests
             Assert.Equal(Main.sqlfar, Main.Text)
             Assert.Equal({"attributes", "history", "htoc"}, Rows("SELECT name FROM sqlite_master WHERE type = 'table' AND name <> 'sqlite_sequence' ORDER BY name").Select(Function(r) r(0)))
             Assert.Equal("Creating Sqlfar: " & name & ".sfr Using Sqlfar Version: 0.0.1 SQLITEVer: 1.0.40.0", Rows("SELECT action FROM history").Single()(0))
+            ' Cancelling the next New Sqlfar keeps the archive just made open.
+            Answer(Sub() item.PerformClick(), Pick(Main.SaveFileDialog1, Nothing))
+            Assert.Equal(name & ".sfr", Main.sqlfar)
+            Assert.Equal(Main.sqlfar, Main.Text)
         Next
         Assert.Empty(Shown)
     End Sub
@@ -33,6 +37,13 @@ Public Class ArchiveTests
             Assert.Contains("Compressed File Count: 1", details)
             Assert.Contains(details, Function(d) d.StartsWith("Creation Info: Created... ") AndAlso d.Contains("Creating Sqlfar: " & archive))
         Next
+        ' An archive past 2 GB (made so here by a sparse tail) opens too.
+        Using fs As New FileStream(archive, FileMode.Open)
+            fs.SetLength(3L << 30)
+        End Using
+        Answer(Sub() Main.ToolStripButton3.PerformClick(), Pick(Main.OpenFileDialog1, archive))
+        Assert.Contains("SqlFar File Size: 3221225472 Bytes", Main.ListBox1.Items.Cast(Of String)())
+        Assert.Equal(2, Main.ListView1.Items.Count)
         Assert.Empty(Shown)
 
         Answer(Sub() Main.ToolStripButton3.PerformClick(), Pick(Main.OpenFileDialog1, MakeFile("junk.sfr", 100)))
