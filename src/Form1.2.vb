@@ -407,9 +407,9 @@ Partial Public Class Form1
                             ' the destination folder and then inflated from there into out_path.
                             ' Every compressed entry reuses that name, and it is deleted after
                             ' each one.
-                            Dim ds As New FileStream(dest_dir & "\" & tmpfile, FileMode.Create)
-                            ds.Write(image, 0, image.Length)
-                            ds.Close()
+                            Using ds As New FileStream(dest_dir & "\" & tmpfile, FileMode.Create)
+                                ds.Write(image, 0, image.Length)
+                            End Using
 
                             Using outfile As FileStream = New FileStream(out_path, FileMode.Create, FileAccess.Write, FileShare.None, 4096)
                                 Using infile As FileStream = New FileStream(dest_dir & "\x_decomp.tmp", FileMode.Open)
@@ -441,9 +441,9 @@ Partial Public Class Form1
                             End If
 
                         Else
-                            Dim fs As New FileStream(out_path, FileMode.Create)
-                            fs.Write(image, 0, image.Length)
-                            fs.Close()
+                            Using fs As New FileStream(out_path, FileMode.Create)
+                                fs.Write(image, 0, image.Length)
+                            End Using
                         End If
 
                         update_hist("Extract Success of Filename: " & vv)

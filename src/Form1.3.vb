@@ -67,9 +67,9 @@ Partial Public Class Form1
                     ' The compressed payload is first written to this fixed temp name in the
                     ' output folder. Any existing file of that name there is overwritten.
                     Dim tfile As String = "x_decomp.tmp"
-                    Dim fs As New System.IO.FileStream(out_dir & "\" & tfile, IO.FileMode.Create)
-                    fs.Write(payload, 0, payload.Length)
-                    fs.Close()
+                    Using fs As New System.IO.FileStream(out_dir & "\" & tfile, IO.FileMode.Create)
+                        fs.Write(payload, 0, payload.Length)
+                    End Using
 
                     ' get_out_path throws for names that resolve outside out_dir. The Catch then
                     ' reports it and the loop moves on to the next selected file.
@@ -95,9 +95,9 @@ Partial Public Class Form1
                         System.IO.File.Delete(out_dir & "\" & tfile)
                     End If
                 Else
-                    Dim fs As New System.IO.FileStream(get_out_path(out_dir, fname), IO.FileMode.Create)
-                    fs.Write(payload, 0, payload.Length)
-                    fs.Close()
+                    Using fs As New System.IO.FileStream(get_out_path(out_dir, fname), IO.FileMode.Create)
+                        fs.Write(payload, 0, payload.Length)
+                    End Using
                 End If
                 update_hist("Extract Success of Filename: " & fname)
                 ToolStripStatusLabel1.Text = "Extract Success of Filename: " & fname

@@ -13,6 +13,7 @@ Partial Public Class Form1
 
     '/ Private Button Click Event 2 - Get A Quick File History
     Private Sub Button2_Click(sender As System.Object, e As EventArgs)
+        Dim sqccon As New System.Data.SQLite.SQLiteConnection
         Try
 
             ' First clear listview3 (Quick History)
@@ -44,9 +45,6 @@ Partial Public Class Form1
 
             ' Declare New SqlServer Command Varible
             Dim sqcmd As New System.Data.SQLite.SQLiteCommand
-
-            ' Declare New SqlServer Connection Variable
-            Dim sqccon As New System.Data.SQLite.SQLiteConnection
 
             ' Set the connections string to current static porinter stor
             sqccon.ConnectionString = "Data Source=" + sqlfar + ";Version=3;New=False;Compress=False;"
@@ -86,6 +84,7 @@ Partial Public Class Form1
             sqccon.Close()
             ' End Try for add to Listview
         Catch ex As Exception
+            sqccon.Close()
             ' Any failure from opening to reading ends up here. Rows already added before the
             ' failure stay in the list.
             MsgBox("Error: 1024, Error Fetching Quick History ", MsgBoxStyle.OkOnly, "SqlFar Error")
@@ -118,7 +117,7 @@ Partial Public Class Form1
         End If
 
         '' Select The First Tab, SQLFAR FILE Tab
-        TabControl1.TabPages(0).Show()
+        TabControl1.SelectedIndex = 0
 
         '' Check to see if delete is being attempted when no sqlfar is open.
         If sqlfar = Nothing Then
@@ -168,6 +167,7 @@ Partial Public Class Form1
                     update_hist("User Deleted File: " + sfilename.ToString)
                     ToolStripStatusLabel1.Text = "User Deleted File: " + sfilename.ToString
                 Catch ex As Exception
+                    sqccon.Close()
                     update_hist("ERROR Trying To Delete File : " + sfilename.ToString)
                     MsgBox("Error: 1025, Error During Toolstrip Deletion ", MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
@@ -216,6 +216,7 @@ Partial Public Class Form1
                     update_hist("User Deleted File: " + sfilename.ToString)
                     ToolStripStatusLabel1.Text = "User Deleted File: " + sfilename.ToString
                 Catch ex As Exception
+                    sqccon.Close()
                     update_hist("ERROR Trying To Delete File : " + sfilename.ToString)
                     ' The code 1026 tells this right-click deletion apart from the toolbar
                     ' deletion (1025).
@@ -296,15 +297,14 @@ Partial Public Class Form1
         history_obj.add_item("FILE: " + ThisQuery)
 
         ' Query The SqlFar File Now
+        ' Declare New SqlServer Connection Variable.
+        Dim sqccon As New System.Data.SQLite.SQLiteConnection
         Try
             ' Bagin The Query. Avoid Exception For Binding To a Filter Item Name, has htoc.filter phantom value. Query Holes are bound to avoid alteration value failures.
             ' Declare New SqlServer Command Varible.
             ' Clear the Groubox1 Listview Compariment Before Beginning The Query
             ListView2.Items.Clear()
             Dim sqcmd As New System.Data.SQLite.SQLiteCommand
-
-            ' Declare New SqlServer Connection Variable.
-            Dim sqccon As New System.Data.SQLite.SQLiteConnection
 
             ' Set the connections string to current static porinter stor
             sqccon.ConnectionString = "Data Source=" + sqlfar + ";Version=3;New=False;Compress=False;"
@@ -355,6 +355,7 @@ Partial Public Class Form1
             Next
             ' End Try for add to Listview
         Catch ex As SQLiteException
+            sqccon.Close()
             ' This takes the line after the first LF of the exception text, so the text must have
             ' at least two lines. With "line one" CR LF "no such column: x" (LF alone under Mono),
             ' element 1 is "no such column: x". The trims remove any CR or LF left around it.

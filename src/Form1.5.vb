@@ -13,6 +13,7 @@ Partial Public Class Form1
             MsgBox("A File Must Be Open (Loaded) In Order To Query A File's History", MsgBoxStyle.OkOnly, "No File Loaded Error")
             Exit Sub
         End If
+        Dim m_dbConn As New SQLite.SQLiteConnection
         Try
             ListView3.Items.Clear()
             'Determine the number of entries to grab from history table
@@ -39,7 +40,6 @@ Partial Public Class Form1
 
             'Open sqlite database and fetch the last X history entries
             Dim m_dbCmd As New SQLite.SQLiteCommand
-            Dim m_dbConn As New SQLite.SQLiteConnection
             m_dbConn.ConnectionString = "Data Source=" + sqlfar + ";Version=3;New=False;Compress=False;"
             m_dbConn.Open()
             m_dbCmd = m_dbConn.CreateCommand()
@@ -71,6 +71,7 @@ Partial Public Class Form1
             ToolStripStatusLabel1.Text = "User Quick Fetched History From : " + sqlfar.ToString()
             'End of The History Table Fetch
         Catch ex As Exception
+            m_dbConn.Close()
             ' Errors only show a message; the column resize below still runs.
             MsgBox("Error: 1032, Error Fetching History Table ", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "SqlFar Error")
         End Try
@@ -138,7 +139,7 @@ Partial Public Class Form1
         'Before deleting something from SqlFar, check if there is anything in the listview control
         'if nothing selected in listview, exit
         If ListView1.SelectedItems.Count = 0 Then MsgBox("Nothing Selected, Cannot Delete!", , "Can't Delete When Nothing is Selected") : Exit Sub
-        TabControl1.TabPages(0).Show()
+        TabControl1.SelectedIndex = 0
         If sqlfar = Nothing Then
             MsgBox("Please Open or Create a Sqlfar before trying to delete files", MsgBoxStyle.OkOnly)
             Exit Sub
@@ -186,6 +187,7 @@ Partial Public Class Form1
                     update_hist("User Deleted File: " + itemr.Text.ToString)
                     ToolStripStatusLabel1.Text = "User Deleted File: " + itemr.Text.ToString
                 Catch exc As Exception
+                    m_dbConn.Close()
                     update_hist("ERROR Trying To Delete File : " + itemr.Text.ToString)
                     MsgBox("Error: 1035, Error Trying Delete Files From SqlFar (Menu Deletion)", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
@@ -234,11 +236,11 @@ Partial Public Class Form1
             Dim bytes As Byte() = Nothing
             ' Each file has its own connection and Try, so one failed file does not stop the
             ' rest of the selection.
+            Dim m_dbConn As New SQLite.SQLiteConnection
             Try
                 Dim lookup_file As String = sname.ToString()
                 ' Declare variables used to look into the database
                 Dim m_dbCmd As New SQLite.SQLiteCommand
-                Dim m_dbConn As New SQLite.SQLiteConnection
                 m_dbConn.ConnectionString = "Data Source=" + sqlfar + ";Version=3;New=False;Compress=False;"
                 m_dbConn.Open()
                 update_hist("Attempting to Extract Filename: " + lookup_file)
@@ -275,9 +277,9 @@ Partial Public Class Form1
                     Dim sjunkdc As String = "x_decomp.tmp"
                     ' The compressed payload is staged in the destination folder under a fixed
                     ' name, and any existing x_decomp.tmp there is overwritten.
-                    Dim fstr As New FileStream(foldersource + "\" + sjunkdc, FileMode.Create)
-                    fstr.Write(bytes, 0, bytes.Length)
-                    fstr.Close()
+                    Using fstr As New FileStream(foldersource + "\" + sjunkdc, FileMode.Create)
+                        fstr.Write(bytes, 0, bytes.Length)
+                    End Using
                     'Decompress bytes
                     Using strMainfile As New FileStream(outputfile, FileMode.Create, FileAccess.Write, FileShare.None, 4096)
                         Using stra_decomp As New FileStream(foldersource + "\" + "x_decomp.tmp", FileMode.Open)
@@ -301,13 +303,14 @@ Partial Public Class Form1
                         System.IO.File.Delete(foldersource + "\" + sjunkdc)
                     End If
                 Else
-                    Dim fstrs As New FileStream(outputfile, FileMode.Create)
-                    fstrs.Write(bytes, 0, bytes.Length)
-                    fstrs.Close()
+                    Using fstrs As New FileStream(outputfile, FileMode.Create)
+                        fstrs.Write(bytes, 0, bytes.Length)
+                    End Using
                 End If
                 update_hist("User Extracted File: " + ssfilename.ToString)
                 ToolStripStatusLabel1.Text = "User Extracted File: " + ssfilename.ToString
             Catch exc As Exception
+                m_dbConn.Close()
                 update_hist("Error While Trying to Extract File (Possibly No Privilages):" + ssfilename.ToString)
                 MsgBox("Error: 1036, Error Trying Extract Files From SqlFar (You Probably Do Not Have Write Privilages to the Destination Directory)", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "SqlFar Error")
             End Try
@@ -371,10 +374,10 @@ Partial Public Class Form1
         ' The query text is recorded before it runs, so failed queries are recorded too.
         history_obj.add_item("HISTORY: " + squery)
         ToolStripStatusLabel1.Text = "User Is Querying The History Table"
+        Dim m_dbConn As New SQLite.SQLiteConnection
         Try
             ListView3.Items.Clear()
             Dim m_dbCmd As New SQLite.SQLiteCommand
-            Dim m_dbConn As New SQLite.SQLiteConnection
             m_dbConn.ConnectionString = "Data Source=" + sqlfar + ";Version=3;New=False;Compress=False;"
             m_dbConn.Open()
             m_dbCmd = m_dbConn.CreateCommand()
@@ -407,6 +410,7 @@ Partial Public Class Form1
                 c.Width = -2
             Next
         Catch seqlex As SQLiteException
+            m_dbConn.Close()
             Dim strse As String = seqlex.ToString()
             ' The text after the first line feed holds the SQLite message, and it is
             ' appended under the user's query so they can correct it.

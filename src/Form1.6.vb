@@ -41,12 +41,12 @@ Partial Public Class Form1
 
             Dim iscompressed As String = ""
             Dim uncompressed_Data As Byte() = Nothing
+            Dim dbconn As New SQLiteConnection
             Try
 
                 Dim outstring As String
                 outstring = sub_I.ToString
                 Dim comm As New SQLiteCommand
-                Dim dbconn As New SQLiteConnection
 
 
                 dbconn.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
@@ -57,8 +57,7 @@ Partial Public Class Form1
                 Me.update_hist("Attempting to Extract Filename: " & outstring)
                 ToolStripStatusLabel1.Text = "Attempting to Extract Filename: " & outstring
                 comm = dbconn.CreateCommand()
-                ' The uid is matched with LIKE, so % or _ in it act as wildcards.
-                comm.CommandText = "SELECT fname,is_compressed,payload FROM htoc where uid like @uid"
+                comm.CommandText = "SELECT fname,is_compressed,payload FROM htoc where uid = @uid"
                 comm.Parameters.AddWithValue("@uid", outstring)
                 Dim reader As SQLiteDataReader
                 reader = comm.ExecuteReader()     'read from db
@@ -84,9 +83,9 @@ Partial Public Class Form1
                     ' DeflateStream reads from a file stream; it is deleted once the output is
                     ' written.
                     Dim decomp_path As String = "x_decomp.tmp"
-                    Dim write_da_file2 As New System.IO.FileStream(dest_dir & "\" & decomp_path, IO.FileMode.Create)
-                    write_da_file2.Write(uncompressed_Data, 0, uncompressed_Data.Length)
-                    write_da_file2.Close()
+                    Using write_da_file2 As New System.IO.FileStream(dest_dir & "\" & decomp_path, IO.FileMode.Create)
+                        write_da_file2.Write(uncompressed_Data, 0, uncompressed_Data.Length)
+                    End Using
 
 
                     Using fileToDecompress As New System.IO.FileStream(out_path, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None, 4096)
@@ -118,14 +117,15 @@ Partial Public Class Form1
                     End If
                 Else
 
-                    Dim write_da_file As New System.IO.FileStream(out_path, IO.FileMode.Create)
-                    write_da_file.Write(uncompressed_Data, 0, uncompressed_Data.Length)
-                    write_da_file.Close()
+                    Using write_da_file As New System.IO.FileStream(out_path, IO.FileMode.Create)
+                        write_da_file.Write(uncompressed_Data, 0, uncompressed_Data.Length)
+                    End Using
                 End If
 
                 Me.update_hist("User Extracted File: " & path.ToString)
                 ToolStripStatusLabel1.Text = "User Extracted File: " & path.ToString
             Catch ex As System.Exception
+                dbconn.Close()
                 Me.update_hist("Error While Trying to Extract File (Possibly No Privilages):" & path.ToString)
                 MsgBox("Error: 1038, Error Extracting Files From File Query Tab (You Probably Do Not Have Write Privilages to the Destination Directory)", , "SqlFar Error")
 
@@ -178,8 +178,7 @@ Partial Public Class Form1
 
                     Dim e2 As String = Nothing
                     Dim sub_I As String
-                    ' Same column 13 uid extraction as in extract; here the match is exact (=),
-                    ' not LIKE.
+                    ' Same column 13 uid extraction and exact (=) match as in extract.
                     sub_I = selecteditm.SubItems(13).Text
                     e2 = Replace(sub_I, "}", "")
                     sub_I = Replace(e2, "ListViewSubItem: {", "")
@@ -201,6 +200,7 @@ Partial Public Class Form1
                         ToolStripStatusLabel1.Text = "User Deleted File:" & selecteditm.Text.ToString
 
                     Catch ex As Exception
+                        dbconn.Close()
                         Me.update_hist("Error While Deleting File:" & selecteditm.Text.ToString)
                         MsgBox("Error: 1039, Error During Toolstrip Deletion Of Files ", , "SqlFar Error")
                     End Try
