@@ -69,10 +69,10 @@ Public Class History
             Dim filteredString As String = Nothing
             Dim filteredString2 As String = Nothing
 
-            ' Both prefixes are removed whichever box receives the text. Replace removes every
-            ' occurrence, not only a leading one.
-            filteredString = Replace(ListBox1.SelectedItem.ToString, "FILE: ", "")
-            filteredString2 = Replace(filteredString, "HISTORY: ", "")
+            ' Both prefixes are removed whichever box receives the text, each only at its first
+            ' occurrence, so a query that repeats its own prefix keeps it.
+            filteredString = Replace(ListBox1.SelectedItem.ToString, "FILE: ", "", 1, 1)
+            filteredString2 = Replace(filteredString, "HISTORY: ", "", 1, 1)
             Form1.insert_from_hist(filteredString2)
 
         Catch ex As Exception
@@ -115,8 +115,8 @@ Public Class History
             Dim filteredString As String = Nothing
             Dim filteredString2 As String = Nothing
 
-            filteredString = Replace(ListBox1.SelectedItem.ToString, "FILE: ", "")
-            filteredString2 = Replace(filteredString, "HISTORY: ", "")
+            filteredString = Replace(ListBox1.SelectedItem.ToString, "FILE: ", "", 1, 1)
+            filteredString2 = Replace(filteredString, "HISTORY: ", "", 1, 1)
             Form1.insert_from_hist_hist(filteredString2)
 
         Catch ex As Exception
@@ -166,9 +166,6 @@ Public Class History
 
 
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' The list is cleared first, so a loaded file replaces the entries instead of
-                ' adding to them. History_Load does not clear.
-                ListBox1.Items.Clear()
                 load_history(OpenFileDialog1.FileName.ToString)
 
             End If
@@ -193,6 +190,9 @@ Public Class History
             ' that the file refers to, so loading reads only the chosen file.
             doc.XmlResolver = Nothing
             doc.Load(fname)
+            ' The list is cleared only once the file has loaded, so a loaded file replaces the
+            ' entries, and a missing or malformed one leaves them as they are.
+            ListBox1.Items.Clear()
             DisplayNode(doc.DocumentElement, 0)
 
         Catch ex As Exception
@@ -263,26 +263,25 @@ Public Class History
                 sOutput = sOutput & ".xml"
             End If
             Try
-                Dim objStreamWriter As StreamWriter
                 ' This constructor overwrites any existing file and writes UTF-8 without a byte
                 ' order mark, which agrees with the declaration written next.
-                objStreamWriter = New StreamWriter(sOutput)
+                Using objStreamWriter As New StreamWriter(sOutput)
 
-                objStreamWriter.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
-                objStreamWriter.WriteLine("<SQLFAR-HISTORY>")
+                    objStreamWriter.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
+                    objStreamWriter.WriteLine("<SQLFAR-HISTORY>")
 
-                For Each lstitem In ListBox1.Items
-                    ' Empty entries are skipped, so they never come back as blank lines after a
-                    ' reload.
-                    If lstitem <> "" Then
-                        ' Escaping turns characters such as <, & and quotes in the query text into
-                        ' entities, so the file stays well-formed; InnerText turns them back on
-                        ' load.
-                        objStreamWriter.WriteLine("<ITEM>" & System.Security.SecurityElement.Escape(lstitem.ToString) & "</ITEM>")
-                    End If
-                Next
-                objStreamWriter.WriteLine("</SQLFAR-HISTORY>")
-                objStreamWriter.Close()
+                    For Each lstitem In ListBox1.Items
+                        ' Empty entries are skipped, so they never come back as blank lines after a
+                        ' reload.
+                        If lstitem <> "" Then
+                            ' Escaping turns characters such as <, & and quotes in the query text into
+                            ' entities, so the file stays well-formed; InnerText turns them back on
+                            ' load.
+                            objStreamWriter.WriteLine("<ITEM>" & System.Security.SecurityElement.Escape(lstitem.ToString) & "</ITEM>")
+                        End If
+                    Next
+                    objStreamWriter.WriteLine("</SQLFAR-HISTORY>")
+                End Using
             Catch Ex As Exception
                 MsgBox("Error: 7006  Target Class Saving ERROR While Tyring to Save XML File: " & sOutput.ToString, MsgBoxStyle.OkOnly, "SqlFar Error")
 
@@ -300,7 +299,6 @@ Public Class History
         Dim fname As String = Globals.History_Dir & "\history.xml"
 
 
-        Dim objTextStream As StreamWriter
         Dim objFile As New System.IO.FileInfo(fname)
 
         ' Both branches write the same content, because StreamWriter creates a missing file. The
@@ -308,18 +306,18 @@ Public Class History
         ' not created and ends in 7008.
         If (objFile.Exists) Then
             Try
-                objTextStream = New StreamWriter(fname)
-                objTextStream.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
-                objTextStream.WriteLine("<SQLFAR-HISTORY>")
+                Using objTextStream As New StreamWriter(fname)
+                    objTextStream.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
+                    objTextStream.WriteLine("<SQLFAR-HISTORY>")
 
-                For Each lstitem In ListBox1.Items
-                    If lstitem <> "" Then
-                        objTextStream.WriteLine("<ITEM>" & System.Security.SecurityElement.Escape(lstitem.ToString) & "</ITEM>")
-                    End If
-                Next
+                    For Each lstitem In ListBox1.Items
+                        If lstitem <> "" Then
+                            objTextStream.WriteLine("<ITEM>" & System.Security.SecurityElement.Escape(lstitem.ToString) & "</ITEM>")
+                        End If
+                    Next
 
-                objTextStream.WriteLine("</SQLFAR-HISTORY>")
-                objTextStream.Close()
+                    objTextStream.WriteLine("</SQLFAR-HISTORY>")
+                End Using
             Catch ex As Exception
                 MsgBox("Error: 7007  ERROR While Tyring to Flush History to XML File (File Exists)", MsgBoxStyle.OkOnly, "SqlFar Error")
 
@@ -328,18 +326,18 @@ Public Class History
         Else
 
             Try
-                objTextStream = New StreamWriter(fname)
-                objTextStream.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
-                objTextStream.WriteLine("<SQLFAR-HISTORY>")
+                Using objTextStream As New StreamWriter(fname)
+                    objTextStream.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
+                    objTextStream.WriteLine("<SQLFAR-HISTORY>")
 
-                For Each lstitem In ListBox1.Items
-                    If lstitem <> "" Then
-                        objTextStream.WriteLine("<ITEM>" & System.Security.SecurityElement.Escape(lstitem.ToString) & "</ITEM>")
-                    End If
-                Next
+                    For Each lstitem In ListBox1.Items
+                        If lstitem <> "" Then
+                            objTextStream.WriteLine("<ITEM>" & System.Security.SecurityElement.Escape(lstitem.ToString) & "</ITEM>")
+                        End If
+                    Next
 
-                objTextStream.WriteLine("</SQLFAR-HISTORY>")
-                objTextStream.Close()
+                    objTextStream.WriteLine("</SQLFAR-HISTORY>")
+                End Using
             Catch ex As Exception
                 MsgBox("Error: 7008  ERROR While Tyring to Flush History to XML File (File Does Not Exist)", MsgBoxStyle.OkOnly, "SqlFar Error")
 
@@ -362,7 +360,7 @@ Public Class History
             If strLine.StartsWith("FILE: ") Then
 
 
-                strLine = Replace(ListBox1.SelectedItem.ToString, "FILE: ", "")
+                strLine = Replace(ListBox1.SelectedItem.ToString, "FILE: ", "", 1, 1)
                 Form1.insert_from_hist(strLine)
 
                 Exit Sub
@@ -370,7 +368,7 @@ Public Class History
             ElseIf strLine.StartsWith("HISTORY: ") Then
 
 
-                strLine = Replace(ListBox1.SelectedItem.ToString, "HISTORY: ", "")
+                strLine = Replace(ListBox1.SelectedItem.ToString, "HISTORY: ", "", 1, 1)
                 Form1.insert_from_hist_hist(strLine)
                 Exit Sub
 

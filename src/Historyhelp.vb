@@ -30,7 +30,7 @@ Public Class HistoryHelp
         txt += "Find All instances of the SqlFar Being Loaded, Perhaps to see all of the Usernames:" & vbNewLine & vbNewLine
         txt += "action like ‘Loaded%’" & vbNewLine & vbNewLine
         txt += "Find All instances of Files Being Deleted, Perhaps to see all of the Usernames performing the deletion:" & vbNewLine & vbNewLine
-        txt += "action like ‘Loaded%’" & vbNewLine & vbNewLine
+        txt += "action like ‘User Deleted%’" & vbNewLine & vbNewLine
         txt += "Find All instances of Files Being Added, perhaps to seel all of the Usernames performing the additions:" & vbNewLine & vbNewLine
         txt += "Action like ‘Adding%’" & vbNewLine & vbNewLine
         txt += "You can Also perform date-time based queries, for example you are trying to determine all the files added on 5 May 2007:" & vbNewLine & vbNewLine
