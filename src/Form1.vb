@@ -44,7 +44,6 @@ Partial Public Class Form1
             Me.ToolStripStatusLabel1.Text = "Creating New Sqlfar..."
             Dim mycommand_sfr As New SQLiteCommand
             Dim myconnection_sfr As New SQLiteConnection
-            Dim sqlfar_valid As SQLiteErrorCode
             Dim sqlfar_name = ""
 
             With SaveFileDialog1
@@ -107,7 +106,7 @@ Partial Public Class Form1
                     mycommand_sfr.CommandText += "out_dir varchar(512), "
                     mycommand_sfr.CommandText += "payload blob);"
 
-                    Dim my_reader As String = mycommand_sfr.ExecuteNonQuery()
+                    mycommand_sfr.ExecuteNonQuery()
                     myconnection_sfr.Close()
                 End If
                 Try
@@ -129,7 +128,7 @@ Partial Public Class Form1
                     mycommand_sfr.CommandText += "destry_when varchar(512), "
                     mycommand_sfr.CommandText += "history varchar(1024));"
 
-                    Dim my_reader As String = mycommand_sfr.ExecuteNonQuery()
+                    mycommand_sfr.ExecuteNonQuery()
                     myconnection_sfr.Close()
 
                 Catch ex As Exception
@@ -153,7 +152,7 @@ Partial Public Class Form1
                     mycommand_sfr.CommandText += "screenxy varchar(128), "
                     mycommand_sfr.CommandText += "username varchar(1024));"
 
-                    Dim my_reader As String = mycommand_sfr.ExecuteNonQuery()
+                    mycommand_sfr.ExecuteNonQuery()
                     myconnection_sfr.Close()
 
                 Catch ex As Exception
@@ -165,9 +164,7 @@ Partial Public Class Form1
                 ' text.
                 Dim mydtg As Date = Now()
                 Dim history_record As String = "Creating Sqlfar: " + sqlfar_name.ToString + " Using Sqlfar Version: " + ProtocolInfo.SqlfarVer.ToString + " SQLITEVer: " + ProtocolInfo.SqliteVer.ToString
-                ' my_computername holds the full OS name and goes into the os column. The machine
-                ' name is my_hostname, which goes into computername.
-                Dim my_computername As String = My.Computer.Info.OSFullName
+                Dim my_osname As String = My.Computer.Info.OSFullName
                 Dim my_osplatform As String = My.Computer.Info.OSPlatform
                 Dim my_osversion As String = My.Computer.Info.OSVersion
                 ' TotalPhysicalMemory is a byte count turned into text; 8 GB gives "8589934592".
@@ -178,9 +175,7 @@ Partial Public Class Form1
                 Dim my_username As String = Environment.UserName
                 Dim myconnection_sfr_insert As New SQLiteConnection
                 Try
-                    Dim my_recorded_time As String = System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
                     Dim mycommand_sfr_insert As New SQLiteCommand
-                    Dim my_valid_insert As SQLiteErrorCode
                     ' The insert uses its own connection, opened after the table steps have closed
                     ' theirs.
                     myconnection_sfr_insert.ConnectionString = "Data Source=" + sqlfar_name + ";Version=3;New=False;Compress=False;"
@@ -191,14 +186,14 @@ Partial Public Class Form1
                     mycommand_sfr_insert.CommandText = "insert into history (dtg,action,os,platform,operatingsys,pmem,computername,screenxy,username) values(@dtg, @action, @os, @platform, @operatingsys, @pmem, @computername, @screenxy, @username);"
                     mycommand_sfr_insert.Parameters.AddWithValue("@dtg", mydtg.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@action", history_record.ToString)
-                    mycommand_sfr_insert.Parameters.AddWithValue("@os", my_computername.ToString)
+                    mycommand_sfr_insert.Parameters.AddWithValue("@os", my_osname.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@platform", my_osplatform.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@operatingsys", my_osversion.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@pmem", my_pmem.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@computername", my_hostname.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@screenxy", my_screenxy.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@username", my_username.ToString)
-                    Dim my_reader_insert_record As String = mycommand_sfr_insert.ExecuteNonQuery()
+                    mycommand_sfr_insert.ExecuteNonQuery()
                     myconnection_sfr_insert.Close()
 
                 Catch ex As Exception
@@ -230,7 +225,6 @@ Partial Public Class Form1
             Me.ToolStripStatusLabel1.Text = "Creating New Sqlfar..."
             Dim mycommand_sfr As New SQLiteCommand
             Dim myconnection_sfr As New SQLiteConnection
-            Dim sqlfar_valid As SQLiteErrorCode
             Dim sqlfar_name = ""
 
             With SaveFileDialog1
@@ -282,7 +276,7 @@ Partial Public Class Form1
                     mycommand_sfr.CommandText += "out_dir varchar(512), "
                     mycommand_sfr.CommandText += "payload blob);"
 
-                    Dim my_reader As String = mycommand_sfr.ExecuteNonQuery()
+                    mycommand_sfr.ExecuteNonQuery()
                     myconnection_sfr.Close()
                 End If
                 Try
@@ -301,7 +295,7 @@ Partial Public Class Form1
                     mycommand_sfr.CommandText += "destry_when varchar(512), "
                     mycommand_sfr.CommandText += "history varchar(1024));"
 
-                    Dim my_reader As String = mycommand_sfr.ExecuteNonQuery()
+                    mycommand_sfr.ExecuteNonQuery()
                     myconnection_sfr.Close()
 
                 Catch ex As Exception
@@ -325,7 +319,7 @@ Partial Public Class Form1
                     mycommand_sfr.CommandText += "screenxy varchar(128), "
                     mycommand_sfr.CommandText += "username varchar(1024));"
 
-                    Dim my_reader As String = mycommand_sfr.ExecuteNonQuery()
+                    mycommand_sfr.ExecuteNonQuery()
                     myconnection_sfr.Close()
 
                 Catch ex As Exception
@@ -334,7 +328,7 @@ Partial Public Class Form1
                 End Try
                 Dim mydtg As Date = Now()
                 Dim history_record As String = "Creating Sqlfar: " + sqlfar_name.ToString + " Using Sqlfar Version: " + ProtocolInfo.SqlfarVer.ToString + " SQLITEVer: " + ProtocolInfo.SqliteVer.ToString
-                Dim my_computername As String = My.Computer.Info.OSFullName
+                Dim my_osname As String = My.Computer.Info.OSFullName
                 Dim my_osplatform As String = My.Computer.Info.OSPlatform
                 Dim my_osversion As String = My.Computer.Info.OSVersion
                 Dim my_pmem As String = My.Computer.Info.TotalPhysicalMemory
@@ -343,23 +337,21 @@ Partial Public Class Form1
                 Dim my_username As String = Environment.UserName
                 Dim myconnection_sfr_insert As New SQLiteConnection
                 Try
-                    Dim my_recorded_time As String = System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
                     Dim mycommand_sfr_insert As New SQLiteCommand
-                    Dim my_valid_insert As SQLiteErrorCode
                     myconnection_sfr_insert.ConnectionString = "Data Source=" + sqlfar_name + ";Version=3;New=False;Compress=False;"
                     myconnection_sfr_insert.Open()
                     mycommand_sfr_insert = myconnection_sfr_insert.CreateCommand()
                     mycommand_sfr_insert.CommandText = "insert into history (dtg,action,os,platform,operatingsys,pmem,computername,screenxy,username) values(@dtg, @action, @os, @platform, @operatingsys, @pmem, @computername, @screenxy, @username);"
                     mycommand_sfr_insert.Parameters.AddWithValue("@dtg", mydtg.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@action", history_record.ToString)
-                    mycommand_sfr_insert.Parameters.AddWithValue("@os", my_computername.ToString)
+                    mycommand_sfr_insert.Parameters.AddWithValue("@os", my_osname.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@platform", my_osplatform.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@operatingsys", my_osversion.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@pmem", my_pmem.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@computername", my_hostname.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@screenxy", my_screenxy.ToString)
                     mycommand_sfr_insert.Parameters.AddWithValue("@username", my_username.ToString)
-                    Dim my_reader_insert_record As String = mycommand_sfr_insert.ExecuteNonQuery()
+                    mycommand_sfr_insert.ExecuteNonQuery()
                     myconnection_sfr_insert.Close()
 
                 Catch ex As Exception

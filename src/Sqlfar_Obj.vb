@@ -211,28 +211,28 @@ Public Class Sqlfar_Obj
         Try
             ' FileInfo is built before any field is set, so a path it rejects leaves every field
             ' at its default: Nothing, False, 0 or DateTime.MinValue.
-            Dim fifo As New System.IO.FileInfo(my_path)
+            Dim file_info As New System.IO.FileInfo(my_path)
             Me.fname = my_path
             ' Extension keeps the dot and is empty when there is none, e.g. "C:\a\b.txt" gives
             ' ".txt".
-            Me.f_type = fifo.Extension.ToString
+            Me.f_type = file_info.Extension
             ' On a machine not joined to a domain this holds the machine name.
             Me.groupname = System.Environment.UserDomainName
             Me.is_compressed = False
             Me.is_encrypted = False
             Me.is_ro = False
             ' Local times. These do not throw for a missing file; the Length read below does.
-            Me.m_time = fifo.LastWriteTime
-            Me.c_time = fifo.CreationTime
-            Me.a_time = fifo.LastAccessTime
-            Me.orig_dir = fifo.Directory.ToString
+            Me.m_time = file_info.LastWriteTime
+            Me.c_time = file_info.CreationTime
+            Me.a_time = file_info.LastAccessTime
+            Me.orig_dir = file_info.Directory.ToString
             ' Literal marker, spelled differently from the one in verify below; compare each
             ' against its own text.
             Me.out_dir = "Not Used"
-            Me.short_fname = fifo.Name
+            Me.short_fname = file_info.Name
             ' Length is a Long, so sizes above Integer.MaxValue bytes fit; a missing file throws
             ' here.
-            Me.size = fifo.Length
+            Me.size = file_info.Length
             Me.zip_size = 0
             Me.username = System.Environment.UserName
             ' Fixed text, separate from ProtocolInfo.SqlfarVer, which holds "0.0.1".
