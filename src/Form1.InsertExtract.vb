@@ -1,7 +1,3 @@
-Imports System.Data.OleDb
-Imports System.IO.File
-Imports System.Data.SqlClient
-Imports System.Data.Odbc
 Imports System.Data.SQLite
 Imports System.IO
 Imports System.IO.Compression
@@ -38,34 +34,27 @@ Partial Public Class Form1
                     ToolStripProgressBar1.Maximum = pb_max
                     For Each sfile As String In filez
                         ToolStripProgressBar1.Value += 1
-                        Dim fullpath As String
                         Dim short_name As String
-                        fullpath = sfile
                         short_name = StripPath(sfile)
                         ToolStripStatusLabel1.Text = "Adding: " & short_name & "... "
                         update_hist("Adding File Uncompressed: " & short_name)
                         ToolStripStatusLabel1.Text = "Adding File Uncompressed: " & short_name
 
-                        Dim fs As New FileStream(fullpath, FileMode.Open, FileAccess.Read)
+                        Dim fs As New FileStream(sfile, FileMode.Open, FileAccess.Read)
                         Dim barr As Byte()
                         ' ReDim to Length - 1 gives an array of exactly Length bytes. An empty
                         ' file gives ReDim (-1), which is a zero-length array.
                         ReDim barr(fs.Length - 1)
                         fs.Read(barr, 0, fs.Length)
                         fs.Close()
-                        Dim app_dir As String
-                        app_dir = System.Environment.CurrentDirectory
-                        Dim sqlfarpath = sqlfar
-                        Dim row_id As String = "htoc"
                         Dim sqlobj As Sqlfar_Obj
                         sqlobj = New Sqlfar_Obj(sfile)
 
 
                         Dim sqlcnx As New SQLiteConnection
                         Try
-                            Dim cnstring As String = "Data Source=" & sqlfarpath & ";Version=3;New=False;Compress=False;"
-                            sqlcnx.ConnectionString = cnstring
-                            Dim ins As Object = "INSERT INTO " & row_id & "(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
+                            sqlcnx.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
+                            Dim ins As String = "INSERT INTO htoc(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
                             Dim cmd As New SQLiteCommand(ins, sqlcnx)
                             ' Uncompressed entries always record zip_size as "0".
                             add_htoc_params(cmd, sqlobj, "0")
@@ -79,8 +68,7 @@ Partial Public Class Form1
 
 
                             sqlcnx.Open()
-                            Dim rowc As String = ""
-                            rowc = cmd.ExecuteNonQuery()
+                            cmd.ExecuteNonQuery()
                             sqlcnx.Close()
 
                             update_list(sqlobj)
@@ -104,16 +92,14 @@ Partial Public Class Form1
                     ToolStripProgressBar1.Maximum = pb_max
                     For Each sfile As String In filez
                         ToolStripProgressBar1.Value += 1
-                        Dim fullpath As String
                         Dim short_name As String
-                        fullpath = sfile
                         short_name = StripPath(sfile)
 
                         ' Every file in the session overwrites the same temp path, because
                         ' FileMode.Create truncates it.
                         Dim tmpfile As String = AppPath & "\sqlfar_tmp_zipper"
                         ' Create Compressed file 
-                        Dim fs1 As New FileStream(fullpath, FileMode.Open, FileAccess.Read)
+                        Dim fs1 As New FileStream(sfile, FileMode.Open, FileAccess.Read)
                         Dim barr_1 As Byte()
                         ReDim barr_1(fs1.Length - 1)
                         fs1.Read(barr_1, 0, fs1.Length)
@@ -176,8 +162,6 @@ Partial Public Class Form1
                         ' False and zip_size 0, so extraction copies them without inflating.
                         If hold_origsize < barr.Length Then
 
-                            Dim sqlfarpath = sqlfar
-                            Dim row_id As String = "htoc"
                             Dim sqlobj As Sqlfar_Obj
                             sqlobj = New Sqlfar_Obj(sfile)
                             sqlobj.is_compressed = False
@@ -185,9 +169,8 @@ Partial Public Class Form1
 
                             Dim sqlcnx As New SQLiteConnection
                             Try
-                                Dim cnstring As String = "Data Source=" & sqlfarpath & ";Version=3;New=False;Compress=False;"
-                                sqlcnx.ConnectionString = cnstring
-                                Dim ins As Object = "INSERT INTO " & row_id & "(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
+                                sqlcnx.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
+                                Dim ins As String = "INSERT INTO htoc(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
                                 Dim cmd As New SQLiteCommand(ins, sqlcnx)
                                 ' zip_size is passed as text apart from sqlobj, so the value bound
                                 ' must match the zip_size just set on sqlobj.
@@ -199,8 +182,7 @@ Partial Public Class Form1
 
 
                                 sqlcnx.Open()
-                                Dim rowc As String = ""
-                                rowc = cmd.ExecuteNonQuery()
+                                cmd.ExecuteNonQuery()
                                 sqlcnx.Close()
 
                                 update_list(sqlobj)
@@ -213,8 +195,6 @@ Partial Public Class Form1
                             End Try
                         Else
 
-                            Dim sqlfarpath = sqlfar
-                            Dim row_id As String = "htoc"
                             Dim sqlobj As Sqlfar_Obj
                             sqlobj = New Sqlfar_Obj(sfile)
                             sqlobj.is_compressed = True
@@ -223,9 +203,8 @@ Partial Public Class Form1
 
                             Dim sqlcnx As New SQLiteConnection
                             Try
-                                Dim cnstring As String = "Data Source=" & sqlfarpath & ";Version=3;New=False;Compress=False;"
-                                sqlcnx.ConnectionString = cnstring
-                                Dim ins As Object = "INSERT INTO " & row_id & "(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
+                                sqlcnx.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
+                                Dim ins As String = "INSERT INTO htoc(fname,is_compressed, is_encrypted,is_ro,ro_key,size,zip_size,atime,mtime,ctime,verify,ver_hash,usern,groupn,env,hostname,osver,orig_dir,out_dir, payload) VALUES(@fname,@is_compressed,@is_encrypted,@is_ro,@ro_key,@size,@zip_size,@atime,@mtime,@ctime,@verify,@ver_hash,@usern,@groupn,@env,@hostname,@osver,@orig_dir,@out_dir, @image)"
                                 Dim cmd As New SQLiteCommand(ins, sqlcnx)
                                 add_htoc_params(cmd, sqlobj, sqlobj.zip_size.ToString)
                                 Dim p As New SQLiteParameter("@image")
@@ -235,8 +214,7 @@ Partial Public Class Form1
 
 
                                 sqlcnx.Open()
-                                Dim rowc As String = ""
-                                rowc = cmd.ExecuteNonQuery()
+                                cmd.ExecuteNonQuery()
                                 sqlcnx.Close()
 
                                 update_list(sqlobj)
@@ -303,7 +281,7 @@ Partial Public Class Form1
 
     Public Sub update_list(ByVal input As Sqlfar_Obj)
         Try
-            Dim lv_item As Object
+            Dim lv_item As ListViewItem
 
             lv_item = New ListViewItem(input.short_fname.ToString)
             lv_item.SubItems.Add(input.is_compressed.ToString)
@@ -331,7 +309,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
-        Dim vv As String = ""
+        Dim entry_name As String = ""
 
         If ListView1.SelectedItems.Count = 0 Then
             MsgBox("Nothing Selected, Cannot Extract!", MsgBoxStyle.OkOnly, "Can't Extract When Nothing is Selected")
@@ -345,8 +323,6 @@ Partial Public Class Form1
             Else
                 Dim dest_dir As String = Nothing
                 Dim lv_row As ListViewItem
-                Dim tempdir_counta As Integer = 0
-                Dim total_size As Integer = 0
                 If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
                     dest_dir = FolderBrowserDialog1.SelectedPath
                 Else
@@ -361,20 +337,19 @@ Partial Public Class Form1
                     Dim lv_key2 As String = lv_row.SubItems(13).Text
                     lv_key = Microsoft.VisualBasic.Replace(lv_key2, "}", "")
                     lv_key2 = Microsoft.VisualBasic.Replace(lv_key, "ListViewSubItem: {", "")
-                    Dim row_id = lv_row.Text.ToString
                     Dim short_name As String = ""
                     Dim compress_flag As String = ""
                     Dim image As Byte() = Nothing
                     Dim sqlcnx As New SQLiteConnection
                     Try
-                        vv = row_id.ToString
+                        entry_name = lv_row.Text
                         Dim cmd As New SQLiteCommand
                         sqlcnx.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
                         Dim qrow As SQLiteDataReader
                         sqlcnx.Open()
 
-                        update_hist("Attempting to Extract Filename: " & vv)
-                        ToolStripStatusLabel1.Text = "Attempting to Extract Filename: " & vv
+                        update_hist("Attempting to Extract Filename: " & entry_name)
+                        ToolStripStatusLabel1.Text = "Attempting to Extract Filename: " & entry_name
 
                         cmd = sqlcnx.CreateCommand
                         cmd.CommandText = "SELECT fname,is_compressed,payload FROM htoc where uid = @uid ;"
@@ -446,12 +421,12 @@ Partial Public Class Form1
                             End Using
                         End If
 
-                        update_hist("Extract Success of Filename: " & vv)
-                        ToolStripStatusLabel1.Text = "Extract Success of Filename: " & vv
+                        update_hist("Extract Success of Filename: " & entry_name)
+                        ToolStripStatusLabel1.Text = "Extract Success of Filename: " & entry_name
 
                     Catch ex As Exception
                         sqlcnx.Close()
-                        update_hist("Error While Trying to Extract File (Possibly No Privilages):" & vv)
+                        update_hist("Error While Trying to Extract File (Possibly No Privilages):" & entry_name)
                         MsgBox("Error: 1017, Error While Extracting Files (You Probably Do Not Have Write Privilages to the Destination Directory)", MsgBoxStyle.OkOnly, "SqlFar Error")
                     End Try
                 Next
