@@ -1,4 +1,4 @@
-Imports System.Data.Sqlite
+Imports System.Data.SQLite
 Imports System.IO
 Imports System.IO.Compression
 
@@ -12,42 +12,35 @@ Partial Public Class Form1
             MsgBox("Nothing Selected, Cannot Extract!", MsgBoxStyle.OkOnly, "Can't Extract When Nothing is Selected")
             Exit Sub
         End If
-        Dim x As ListViewItem
-        Dim z As ListView.SelectedListViewItemCollection
         Dim out_dir As String = Nothing
-        Dim y, v As Integer
-        y = 0
-        v = 0
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
             out_dir = FolderBrowserDialog1.SelectedPath
         Else
             Exit Sub
         End If
-        z = ListView1.SelectedItems()
-        For Each x In z
+        For Each item As ListViewItem In ListView1.SelectedItems
             Dim n As String = Nothing
             ' The uid is the subitem's Text (its ToString differs between .NET and Mono); the two
             ' Replace calls below leave that bare uid as it is. Index 13 must stay the uid column
             ' that open_sqlfar adds last.
-            Dim s As String = x.SubItems(13).Text
-            Dim n1 As String = Nothing
+            Dim s As String = item.SubItems(13).Text
+            Dim uid As String = Nothing
             n = Replace(s, "}", "")
-            n1 = Replace(n, "ListViewSubItem: {", "")
-            Dim indat As String = x.Text.ToString
+            uid = Replace(n, "ListViewSubItem: {", "")
+            Dim entry_name As String = item.Text
             Dim fname As String = ""
             Dim is_comp As String = ""
             Dim payload As Byte() = Nothing
             Dim myConnection = New SQLiteConnection
             Try
-                Dim infile As String = indat.ToString
                 Dim myCommand As New SQLiteCommand
                 myConnection.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
                 myConnection.Open()
-                update_hist("Attempting to Extract Filename: " & infile)
-                ToolStripStatusLabel1.Text = "Attempting to Extract Filename: " & infile
+                update_hist("Attempting to Extract Filename: " & entry_name)
+                ToolStripStatusLabel1.Text = "Attempting to Extract Filename: " & entry_name
                 myCommand = myConnection.CreateCommand
                 myCommand.CommandText = "SELECT fname,is_compressed,payload FROM htoc where uid = @uid ;"
-                myCommand.Parameters.AddWithValue("@uid", n1)
+                myCommand.Parameters.AddWithValue("@uid", uid)
                 Dim SQLiteReader As SQLiteDataReader = myCommand.ExecuteReader()
                 With SQLiteReader
                     If .HasRows Then
@@ -162,7 +155,7 @@ Partial Public Class Form1
     ''' Builds the creation summary from history row 1, the first logged action. Errors are shown
     ''' here and not rethrown.
     ''' </summary>
-    Private Function get_init()
+    Private Function get_init() As String
         Dim returns As String = Nothing
         Dim myConnection = New SQLiteConnection
         Try
@@ -202,10 +195,10 @@ Partial Public Class Form1
         Catch ex As Exception
             MsgBox("Error: 1021, Error During SqlFar Initialization ", MsgBoxStyle.OkOnly, "SqlFar Error")
         End Try
-        Dim inday As FileInfo = New FileInfo(infile)
+        Dim archive_info As FileInfo = New FileInfo(infile)
         ListBox1.Items.Clear()
         Dim tfile_count As Integer = 0
-        Dim fsize As Long = inday.Length
+        Dim fsize As Long = archive_info.Length
         Dim compc As Integer = 0
         Dim uncompc As Integer = 0
         Dim encryptc As Integer = 0
@@ -272,9 +265,9 @@ Partial Public Class Form1
             ListBox1.Items.Add("UN-Compressed File Count: " & uncompc.ToString)
             ListBox1.Items.Add("Encrypted File Count: " & encryptc.ToString)
             ListBox1.Items.Add("UN-Encrypted File Count: " & unencryptc.ToString)
-            ListBox1.Items.Add("Created: " & inday.CreationTime.ToString)
-            ListBox1.Items.Add("Last Accessed: " & inday.LastAccessTime.ToString)
-            ListBox1.Items.Add("Last Write: " & inday.LastWriteTime.ToString)
+            ListBox1.Items.Add("Created: " & archive_info.CreationTime.ToString)
+            ListBox1.Items.Add("Last Accessed: " & archive_info.LastAccessTime.ToString)
+            ListBox1.Items.Add("Last Write: " & archive_info.LastWriteTime.ToString)
             ListBox1.Items.Add("Currently Being Accessed By: " & Environment.UserName & " On System Hostname: " & Environment.MachineName.ToString)
 
 
@@ -307,10 +300,7 @@ Partial Public Class Form1
         Dim myConnection = New SQLiteConnection
         Try
             Dim dtg As DateTime = Now()
-            Dim tdat As String
             Dim myCommand As New SQLiteCommand
-            Dim RetCode As SQLiteErrorCode
-            tdat = indat
 
             Dim tos As String = My.Computer.Info.OSFullName
             Dim tplatform As String = My.Computer.Info.OSPlatform
@@ -322,9 +312,6 @@ Partial Public Class Form1
             Dim tscr As String = myScreenSize.ToString
             Dim tusr As String = Environment.UserName
 
-            Dim t_now As String
-            Dim n As DateTime = DateTime.Now
-            t_now = n.ToString("yyyy-MM-dd HH:mm:ss")
 
             myConnection.ConnectionString = "Data Source=" & sqlfar & ";Version=3;New=False;Compress=False;"
             myConnection.Open()
@@ -333,7 +320,7 @@ Partial Public Class Form1
             ' dtg is stored in the current culture's date format, so its text form depends on the
             ' machine that did the logging.
             myCommand.Parameters.AddWithValue("@dtg", dtg.ToString)
-            myCommand.Parameters.AddWithValue("@action", tdat.ToString)
+            myCommand.Parameters.AddWithValue("@action", indat.ToString)
             myCommand.Parameters.AddWithValue("@os", tos.ToString)
             myCommand.Parameters.AddWithValue("@platform", tplatform.ToString)
             myCommand.Parameters.AddWithValue("@operatingsys", tosv.ToString)
@@ -342,7 +329,7 @@ Partial Public Class Form1
             myCommand.Parameters.AddWithValue("@screenxy", tscr.ToString)
             myCommand.Parameters.AddWithValue("@username", tusr.ToString)
 
-            Dim x As String = myCommand.ExecuteNonQuery()
+            myCommand.ExecuteNonQuery()
             myConnection.Close()
             ToolStripStatusLabel1.Text = "Updating History Table..."
         Catch ex As Exception
