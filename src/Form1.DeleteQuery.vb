@@ -11,7 +11,7 @@ Partial Public Class Form1
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
 
-    '/ Private Button Click Event 2 - Get A Quick File History
+    ' Get A Quick File History
     Private Sub Button2_Click(sender As System.Object, e As EventArgs)
         Dim sqccon As New System.Data.SQLite.SQLiteConnection
         Try
@@ -43,10 +43,10 @@ Partial Public Class Form1
                 AmountToShow = 1000
             End If
 
-            ' Declare New SqlServer Command Varible
+            ' Declare New SQLite Command Variable
             Dim sqcmd As New System.Data.SQLite.SQLiteCommand
 
-            ' Set the connections string to current static porinter stor
+            ' Set the connection string to the open SqlFar
             sqccon.ConnectionString = "Data Source=" + sqlfar + ";Version=3;New=False;Compress=False;"
             ' Open the connection
             sqccon.Open()
@@ -100,14 +100,14 @@ Partial Public Class Form1
         ' End of button2 Click Event
     End Sub
 
-    '/ Create on AboutBox Form DiaLog
+    ' Show the AboutBox Form
     Private Sub AboutPofarToolStripMenuItem_Click(sender As System.Object, e As EventArgs) Handles AboutPofarToolStripMenuItem.Click
         Dim frmAbout As New AboutBox()
         ' Show is non-modal, so each click opens another About window.
         frmAbout.Show()
     End Sub
 
-    '/ Toolstrip Deletion 2 from control bar, traps phantom return vals.
+    ' Toolstrip Deletion from the control bar.
     Private Sub ToolStripButton4_Click(sender As System.Object, e As EventArgs) Handles ToolStripButton4.Click
 
         '' First Check to see if there is anythign in the listview box selected.
@@ -127,9 +127,9 @@ Partial Public Class Form1
 
         Dim resp1 As Integer = MsgBox("Really Delete File(s)? This Action CANNOT Be Undone!", MsgBoxStyle.YesNo, "Making Sure!")
 
-        ' MsgBox returns 7 for No and 6 for Yes. No leaves before anything is deleted.
-        If resp1 = 7 Then Exit Sub
-        If resp1 = 6 Then
+        ' No leaves before anything is deleted.
+        If resp1 = MsgBoxResult.No Then Exit Sub
+        If resp1 = MsgBoxResult.Yes Then
 
             Dim lb1 As ListViewItem
             Dim lbc As ListView.SelectedListViewItemCollection
@@ -178,7 +178,7 @@ Partial Public Class Form1
         open_sqlfar(sqlfar)
     End Sub
 
-    '/ Delete Selection 1 From Right Click Menu, traps phantom return vals.
+    ' Delete Selection From Right Click Menu.
     Private Sub DeleteSelecteToolStripMenuItem_Click(sender As System.Object, e As EventArgs) Handles DeleteSelecteToolStripMenuItem.Click
         If ListView1.SelectedItems.Count = 0 Then
             MsgBox("Nothing Selected, Cannot Delete!", MsgBoxStyle.OkOnly, "Can't Delete When Nothing is Selected")
@@ -186,8 +186,8 @@ Partial Public Class Form1
         End If
         Dim resp1 As Integer = MsgBox("Really Delete File(s)? This Action CANNOT Be Undone!", MsgBoxStyle.YesNo, "Making Sure!")
 
-        If resp1 = 7 Then Exit Sub
-        If resp1 = 6 Then
+        If resp1 = MsgBoxResult.No Then Exit Sub
+        If resp1 = MsgBoxResult.Yes Then
 
             Dim lb1 As ListViewItem
             Dim lbc As ListView.SelectedListViewItemCollection
@@ -228,7 +228,7 @@ Partial Public Class Form1
         open_sqlfar(sqlfar)
     End Sub
 
-    '/ Drag Drop Entries to SqlFar Explorer Box, traps Watson exceptions.
+    ' Drag Drop Entries to SqlFar Explorer Box.
     Private Sub ListView1_DragDrop(sender As Object, e As DragEventArgs) Handles ListView1.DragDrop
         Try
             ' Is Nothing only catches an unset path. An empty string passes this check and reaches
@@ -257,7 +257,7 @@ Partial Public Class Form1
 
     End Sub
 
-    '/ Additionl Drag Drop Receptors, Passthru
+    ' Accept File Drops On The SqlFar Explorer Box
     Private Sub ListView1_DragEnter(sender As Object, e As DragEventArgs) Handles ListView1.DragEnter
         Try
             ' The effect is set only for file drops. Any other data keeps the default effect, so
@@ -271,7 +271,7 @@ Partial Public Class Form1
 
     End Sub
 
-    ' Query a File By Filters On The Command Window, Traps Return Value From Phantom FIlter Attribute of SqlDbDataBinding.
+    ' Query a File By Filters On The Command Window.
     Private Sub Button1_Click_1(sender As System.Object, e As EventArgs) Handles Button1.Click
 
         ' First Clear The Window Section Entries.
@@ -297,16 +297,15 @@ Partial Public Class Form1
         history_obj.add_item("FILE: " + ThisQuery)
 
         ' Query The SqlFar File Now
-        ' Declare New SqlServer Connection Variable.
+        ' Declare New SQLite Connection Variable.
         Dim sqccon As New System.Data.SQLite.SQLiteConnection
         Try
-            ' Bagin The Query. Avoid Exception For Binding To a Filter Item Name, has htoc.filter phantom value. Query Holes are bound to avoid alteration value failures.
-            ' Declare New SqlServer Command Varible.
+            ' Declare New SQLite Command Variable.
             ' Clear the Groubox1 Listview Compariment Before Beginning The Query
             ListView2.Items.Clear()
             Dim sqcmd As New System.Data.SQLite.SQLiteCommand
 
-            ' Set the connections string to current static porinter stor
+            ' Set the connection string to the open SqlFar
             sqccon.ConnectionString = "Data Source=" + sqlfar + ";Version=3;New=False;Compress=False;"
             ' Open the connection
             sqccon.Open()
