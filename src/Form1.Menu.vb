@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Security.Cryptography
 Imports System.Data.SQLite
 Imports System.IO.Compression
 
@@ -50,7 +49,7 @@ Partial Public Class Form1
             With m_dbReader
 
                 If .HasRows Then
-                    Dim litemf As Object
+                    Dim litemf As ListViewItem
                     While .Read()
                         litemf = New ListViewItem(.Item(0).ToString)
                         litemf.SubItems.Add(.Item(1).ToString)
@@ -73,7 +72,7 @@ Partial Public Class Form1
         Catch ex As Exception
             m_dbConn.Close()
             ' Errors only show a message; the column resize below still runs.
-            MsgBox("Error: 1032, Error Fetching History Table ", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "SqlFar Error")
+            MsgBox("Error: 1032, Error Fetching History Table ", MsgBoxStyle.OkOnly, "SqlFar Error")
         End Try
         Dim c As ColumnHeader
         For Each c In Me.ListView3.Columns
@@ -105,7 +104,7 @@ Partial Public Class Form1
                 open_sqlfar(sqlfar)
             End If
         Catch ex As Exception
-            MsgBox("Error: 1033, Error Clearing User Interface ", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "SqlFar Error")
+            MsgBox("Error: 1033, Error Clearing User Interface ", MsgBoxStyle.OkOnly, "SqlFar Error")
         End Try
     End Sub
     ''''''''''''''''
@@ -129,7 +128,7 @@ Partial Public Class Form1
             ' refresh ListView1.
             addfiles_object.Show()
         Catch ex As Exception
-            MsgBox("Error: 1034, Error Trying To Add Files To SqlFar ", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "SqlFar Error")
+            MsgBox("Error: 1034, Error Trying To Add Files To SqlFar ", MsgBoxStyle.OkOnly, "SqlFar Error")
         End Try
 
 
@@ -154,7 +153,6 @@ Partial Public Class Form1
         If SingleMsgBoxResult = MsgBoxResult.Yes Then
             Dim m_dbCmd As New SQLite.SQLiteCommand
             Dim m_dbConn As New SQLite.SQLiteConnection
-            Dim stemps As String
             'if something is selected, loop through items and delete
             For Each itemr As ListViewItem In Me.ListView1.SelectedItems
                 'What is done here is the following, the listview stores a hidden attribute
@@ -182,14 +180,14 @@ Partial Public Class Form1
                     m_dbCmd.Parameters.AddWithValue("@uid", sresult.ToString())
                     ' This is the number of rows removed. It is 0 when the uid no longer
                     ' exists, and the deletion is still logged as done.
-                    stemps = m_dbCmd.ExecuteNonQuery()
+                    m_dbCmd.ExecuteNonQuery()
                     m_dbConn.Close()
                     update_hist("User Deleted File: " + itemr.Text.ToString)
                     ToolStripStatusLabel1.Text = "User Deleted File: " + itemr.Text.ToString
                 Catch exc As Exception
                     m_dbConn.Close()
                     update_hist("ERROR Trying To Delete File : " + itemr.Text.ToString)
-                    MsgBox("Error: 1035, Error Trying Delete Files From SqlFar (Menu Deletion)", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "SqlFar Error")
+                    MsgBox("Error: 1035, Error Trying Delete Files From SqlFar (Menu Deletion)", MsgBoxStyle.OkOnly, "SqlFar Error")
                 End Try
             Next
         End If
@@ -207,20 +205,18 @@ Partial Public Class Form1
             Exit Sub
         End If
         Dim item As ListViewItem
-        Dim foldersource As String = Nothing
+        Dim dest_dir As String = Nothing
         'Open the folder browser dialog so the user can choose what directory to extract to
-        Dim selecteditems As Integer = 0
-        Dim extract_counter As Integer = 0
         ' Cancelling the folder dialog leaves without extracting or logging anything.
         If (FolderBrowserDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
-            foldersource = FolderBrowserDialog1.SelectedPath
+            dest_dir = FolderBrowserDialog1.SelectedPath
         Else
             Exit Sub
         End If
         'Loop through each item selected, extract from db, decompress if necessary then save
         For Each item In Me.ListView1.SelectedItems
             ' Exact Same Piece of Code Seen Earlier, it just basically deals with
-            ' saleplay items stored in the listview control, used to do lookups against database
+            ' the uid stored in the listview control, used to do lookups against database
             Dim scleanIt As String = Nothing
             ' Same uid reading as in the delete handler: the Text "42" stays "42".
             Dim sresult As String = item.SubItems(13).Text
@@ -269,20 +265,20 @@ Partial Public Class Form1
                 ' leave it open.
                 m_dbConn.Close() ' Finished fetching information about the current file.
 
-                Dim outputfile As String = extract_target(foldersource, ssfilename.ToString())
+                Dim outputfile As String = extract_target(dest_dir, ssfilename.ToString())
                 ' The flag is compared as text, so only a stored value that reads exactly
                 ' "True" triggers decompression.
                 If iscompressed = "True" Then
                     'Write bytes into a file
-                    Dim sjunkdc As String = "x_decomp.tmp"
+                    Dim tmpfile As String = "x_decomp.tmp"
                     ' The compressed payload is staged in the destination folder under a fixed
                     ' name, and any existing x_decomp.tmp there is overwritten.
-                    Using fstr As New FileStream(foldersource + "\" + sjunkdc, FileMode.Create)
+                    Using fstr As New FileStream(dest_dir + "\" + tmpfile, FileMode.Create)
                         fstr.Write(bytes, 0, bytes.Length)
                     End Using
                     'Decompress bytes
                     Using strMainfile As New FileStream(outputfile, FileMode.Create, FileAccess.Write, FileShare.None, 4096)
-                        Using stra_decomp As New FileStream(foldersource + "\" + "x_decomp.tmp", FileMode.Open)
+                        Using stra_decomp As New FileStream(dest_dir + "\" + tmpfile, FileMode.Open)
                             ' DeflateStream expects raw deflate data with no gzip header.
                             Using decompressionStream As New DeflateStream(stra_decomp, CompressionMode.Decompress)
                                 Dim decompBuffer(4095) As Byte
@@ -299,8 +295,8 @@ Partial Public Class Form1
                         End Using
                     End Using
                     ' The staging file is removed only after all three streams have closed.
-                    If System.IO.File.Exists(foldersource + "\" + sjunkdc) = True Then
-                        System.IO.File.Delete(foldersource + "\" + sjunkdc)
+                    If System.IO.File.Exists(dest_dir + "\" + tmpfile) = True Then
+                        System.IO.File.Delete(dest_dir + "\" + tmpfile)
                     End If
                 Else
                     Using fstrs As New FileStream(outputfile, FileMode.Create)
@@ -312,7 +308,7 @@ Partial Public Class Form1
             Catch exc As Exception
                 m_dbConn.Close()
                 update_hist("Error While Trying to Extract File (Possibly No Privilages):" + ssfilename.ToString)
-                MsgBox("Error: 1036, Error Trying Extract Files From SqlFar (You Probably Do Not Have Write Privilages to the Destination Directory)", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "SqlFar Error")
+                MsgBox("Error: 1036, Error Trying Extract Files From SqlFar (You Probably Do Not Have Write Privilages to the Destination Directory)", MsgBoxStyle.OkOnly, "SqlFar Error")
             End Try
         Next
         ' This is logged even when every file failed.
@@ -386,7 +382,7 @@ Partial Public Class Form1
             Dim m_dbReader As SQLite.SQLiteDataReader = m_dbCmd.ExecuteReader()
             With m_dbReader
                 If .HasRows Then
-                    Dim litem As Object
+                    Dim litem As ListViewItem
                     While .Read()
                         litem = New ListViewItem(.Item(0).ToString)
                         litem.SubItems.Add(.Item(1).ToString)
