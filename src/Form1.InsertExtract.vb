@@ -387,7 +387,7 @@ Partial Public Class Form1
                             End Using
 
                             Using outfile As FileStream = New FileStream(out_path, FileMode.Create, FileAccess.Write, FileShare.None, 4096)
-                                Using infile As FileStream = New FileStream(dest_dir & "\x_decomp.tmp", FileMode.Open)
+                                Using infile As FileStream = New FileStream(dest_dir & "\" & tmpfile, FileMode.Open)
                                     Using inflating As New DeflateStream(infile, CompressionMode.Decompress)
 
                                         Dim buffer As Byte() = New Byte(4095) {}

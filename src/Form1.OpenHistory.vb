@@ -67,7 +67,7 @@ Partial Public Class Form1
                     ' get_out_path throws for names that resolve outside out_dir. The Catch then
                     ' reports it and the loop moves on to the next selected file.
                     Using fsOut As IO.FileStream = New IO.FileStream(get_out_path(out_dir, fname.ToString), FileMode.Create, FileAccess.Write, FileShare.None, 4096)
-                        Using fsIn As New IO.FileStream(out_dir & "\x_decomp.tmp", FileMode.Open)
+                        Using fsIn As New IO.FileStream(out_dir & "\" & tfile, FileMode.Open)
                             ' DeflateStream expects raw deflate data with no gzip or zlib header
                             ' around it.
                             Using back As New IO.Compression.DeflateStream(fsIn, IO.Compression.CompressionMode.Decompress)
