@@ -17,9 +17,6 @@ Partial Public Class Form1
         Dim selected_Items As ListView.SelectedListViewItemCollection
         selected_Items = ListView2.SelectedItems
 
-        Dim cancel As Integer
-        Dim err As Integer = 0
-        cancel = 0
 
         If (FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             dest_dir = FolderBrowserDialog1.SelectedPath 'Gets the selected path
@@ -28,11 +25,9 @@ Partial Public Class Form1
         End If
 
         For Each selectedItem In selected_Items
-            Dim path As String = ""
-            Dim numSubItems As Integer
+            Dim fname As String = ""
             Dim e2 As String = Nothing
             Dim sub_I As String
-            numSubItems = selectedItem.Index
             ' Column 13 holds the uid, read as the subitem's Text since its ToString differs
             ' between .NET and Mono; the stripping below leaves that bare text as it is.
             sub_I = selectedItem.SubItems(13).Text
@@ -40,7 +35,7 @@ Partial Public Class Form1
             sub_I = Replace(e2, "ListViewSubItem: {", "")
 
             Dim iscompressed As String = ""
-            Dim uncompressed_Data As Byte() = Nothing
+            Dim payload As Byte() = Nothing
             Dim dbconn As New SQLiteConnection
             Try
 
@@ -66,15 +61,15 @@ Partial Public Class Form1
                         ' If several rows match, the values from the last row read are the ones
                         ' written out.
                         Do While .Read = True
-                            path = .Item(0)
+                            fname = .Item(0)
                             iscompressed = .Item(1)
-                            uncompressed_Data = DirectCast(.Item(2), Byte())
+                            payload = .Item(2)
                         Loop
                     End If
                 End With
                 dbconn.Close()
 
-                Dim out_path As String = ResolveExtractPath(dest_dir, path)
+                Dim out_path As String = ResolveExtractPath(dest_dir, fname)
 
                 ' Option Strict Off turns the column value into a string; only the exact text True
                 ' selects decompression.
@@ -83,30 +78,30 @@ Partial Public Class Form1
                     ' DeflateStream reads from a file stream; it is deleted once the output is
                     ' written.
                     Dim decomp_path As String = "x_decomp.tmp"
-                    Using write_da_file2 As New System.IO.FileStream(dest_dir & "\" & decomp_path, IO.FileMode.Create)
-                        write_da_file2.Write(uncompressed_Data, 0, uncompressed_Data.Length)
+                    Using ds As New System.IO.FileStream(dest_dir & "\" & decomp_path, IO.FileMode.Create)
+                        ds.Write(payload, 0, payload.Length)
                     End Using
 
 
-                    Using fileToDecompress As New System.IO.FileStream(out_path, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None, 4096)
-                        Using realfile As New System.IO.FileStream(dest_dir & "\" & decomp_path, System.IO.FileMode.Open)
+                    Using outfile As New System.IO.FileStream(out_path, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None, 4096)
+                        Using infile As New System.IO.FileStream(dest_dir & "\" & decomp_path, System.IO.FileMode.Open)
                             ' Raw Deflate data with no gzip or zlib header is expected.
-                            Using strem2unz As New System.IO.Compression.DeflateStream(realfile, System.IO.Compression.CompressionMode.Decompress)
+                            Using inflating As New System.IO.Compression.DeflateStream(infile, System.IO.Compression.CompressionMode.Decompress)
                                 Dim buffer As Byte() = New Byte(4095) {}
                                 Dim nRead As Integer
 
                                 Do
                                     ' Reads up to 4096 bytes at a time; a return of 0 means the
                                     ' stream has ended.
-                                    nRead = strem2unz.Read(buffer, 0, 4096)
+                                    nRead = inflating.Read(buffer, 0, 4096)
                                     If nRead = 0 Then
                                         Exit Do
                                     End If
 
-                                    fileToDecompress.Write(buffer, 0, nRead)
+                                    outfile.Write(buffer, 0, nRead)
                                 Loop
 
-                                fileToDecompress.Flush()
+                                outfile.Flush()
                             End Using
                         End Using
                     End Using
@@ -117,16 +112,16 @@ Partial Public Class Form1
                     End If
                 Else
 
-                    Using write_da_file As New System.IO.FileStream(out_path, IO.FileMode.Create)
-                        write_da_file.Write(uncompressed_Data, 0, uncompressed_Data.Length)
+                    Using fs As New System.IO.FileStream(out_path, IO.FileMode.Create)
+                        fs.Write(payload, 0, payload.Length)
                     End Using
                 End If
 
-                Me.update_hist("User Extracted File: " & path.ToString)
-                ToolStripStatusLabel1.Text = "User Extracted File: " & path.ToString
+                Me.update_hist("User Extracted File: " & fname)
+                ToolStripStatusLabel1.Text = "User Extracted File: " & fname
             Catch ex As System.Exception
                 dbconn.Close()
-                Me.update_hist("Error While Trying to Extract File (Possibly No Privilages):" & path.ToString)
+                Me.update_hist("Error While Trying to Extract File (Possibly No Privilages):" & fname)
                 MsgBox("Error: 1038, Error Extracting Files From File Query Tab (You Probably Do Not Have Write Privilages to the Destination Directory)", , "SqlFar Error")
 
             End Try
@@ -221,8 +216,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim hhelp1 As New FileQueryHelp
-        hhelp1.Show()
+        Dim qhelp As New FileQueryHelp
+        qhelp.Show()
     End Sub
     Private Sub ShowHelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowHelpToolStripMenuItem.Click
         Try
