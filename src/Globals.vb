@@ -11,10 +11,7 @@ Module Globals
     ''' Takes MyDocuments plus a trailing backslash.
     ''' </summary>
     Public TEMP_DIR As String = History_Dir & "\"
-    ''' <summary>
-    ''' Untyped, so Object under Option Strict Off.
-    ''' </summary>
-    Public Install_Dir = My.Application.Info.DirectoryPath.ToString
+    Public Install_Dir As String = My.Application.Info.DirectoryPath
 End Module
 
 Public Class Hist_OBJ

@@ -207,7 +207,6 @@ Public Class History
 
     Private Sub DisplayNode(ByVal node As XmlNode, ByVal depth As Integer)
         Dim child As XmlNode
-        Dim val As Object
         Try
             For Each child In node.ChildNodes
 
@@ -216,7 +215,6 @@ Public Class History
                 ' routines. Only direct children of the root are read, so nested ITEM elements are
                 ' ignored.
                 If child.Name = "ITEM" Then
-                    val = child.InnerText.ToString
                     ListBox1.Items.Add(child.InnerText.ToString)
                 End If
 
@@ -295,7 +293,6 @@ Public Class History
     '   Save HISTORY to the Default File
     ' ==========================================================================================
     Public Sub flush_history()
-        Dim bla As System.Xml.XmlNode = Nothing
         Dim fname As String = Globals.History_Dir & "\history.xml"
 
 
